@@ -579,6 +579,49 @@ namespace SELTARIA.COMN
             return resultCls;
         }
 
+        /// <summary>
+        /// 行の書式コピー（例："B6:EC6" → "B8:EC8"）
+        /// </summary>
+        /// <param name="source">コピー元のセル範囲</param>
+        /// <param name="destination">コピー先のセル範囲</param>
+        public ResultExcelInfoPerson CopyRows(string source, string destination)
+        {
+            ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
+            try
+            {
+                this.Range1 = this.ObjSheet.Range[source];
+                this.Range2 = this.ObjSheet.Range[destination];
+                this.Range1.Copy(this.Range2);
+                resultCls.IsResult = true;
+            }
+            catch (Exception e)
+            {
+                resultCls.ResultContent = e.Message;
+            }
+            return resultCls;
+        }
+
+        /// <summary>
+        /// 行の削除（下の行を上に詰める）
+        /// </summary>
+        /// <param name="firstRow">削除する最初の行</param>
+        /// <param name="lastRow">削除する最後の行</param>
+        public ResultExcelInfoPerson DeleteRows(int firstRow, int lastRow)
+        {
+            ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
+            try
+            {
+                this.Range = this.ObjSheet.Range["A" + firstRow + ":A" + lastRow];
+                this.Range.EntireRow.Delete(Excel.XlDeleteShiftDirection.xlShiftUp);
+                resultCls.IsResult = true;
+            }
+            catch (Exception e)
+            {
+                resultCls.ResultContent = e.Message;
+            }
+            return resultCls;
+        }
+
         #endregion 行の操作
 
         #region 列の操作
@@ -665,7 +708,7 @@ namespace SELTARIA.COMN
                 // at the sheet it held before the call.
                 Excel.Worksheet ws_new_sheet = this.ObjBook.Sheets.Add(this.ObjSheet, Type.Missing, 1, Type.Missing) as Excel.Worksheet;
                 ws_new_sheet.Name = newSheetName;
-                Marshal.ReleaseComObject(ws_new_sheet);
+                ReleaseComObject(ws_new_sheet);
 
                 resultCls.IsResult = true;
             }
@@ -693,8 +736,8 @@ namespace SELTARIA.COMN
                 // always found at no + 1. Example: copying sheet 2 gives the new sheet index 3.
                 Excel.Worksheet ws2 = (Excel.Worksheet)ObjBook.Sheets[no + 1];
                 ws2.Name = newSheetName;
-                Marshal.ReleaseComObject(ws);
-                Marshal.ReleaseComObject(ws2);
+                ReleaseComObject(ws);
+                ReleaseComObject(ws2);
                 resultCls.IsResult = true;
             }
             catch (Exception e)
@@ -892,7 +935,7 @@ namespace SELTARIA.COMN
                 double left = (double)this.Range.Left;
                 double top = (double)this.Range.Top;
                 // The returned Shape is released at once because only its placement is needed.
-                Marshal.ReleaseComObject((object)this.ObjSheet.Shapes.AddPicture(filePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, (float)left, (float)top, (float)width, (float)height));
+                ReleaseComObject((object)this.ObjSheet.Shapes.AddPicture(filePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, (float)left, (float)top, (float)width, (float)height));
                 resultCls.IsResult = true;
             }
             catch (Exception e)
@@ -1063,17 +1106,17 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             if (this.Range != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(Range);
+                ReleaseComObject(Range);
                 this.Range = null;
             }
             if (this.Range1 != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(Range1);
+                ReleaseComObject(Range1);
                 this.Range1 = null;
             }
             if (this.Range2 != null)
             {
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(Range2);
+                ReleaseComObject(Range2);
                 this.Range2 = null;
             }
             resultCls.IsResult = true;
@@ -1088,15 +1131,15 @@ namespace SELTARIA.COMN
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             //終了時にはオブジェクトごと解放しないとファイルが閉じない等の不具合が発生することがある。
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjSheet);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjSheets);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjBook);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjBooks);
+            ReleaseComObject(ObjSheet);
+            ReleaseComObject(ObjSheets);
+            ReleaseComObject(ObjBook);
+            ReleaseComObject(ObjBooks);
 
             // The workbook is not closed first, so unsaved changes may cause a prompt when alerts
             // are on.
             ObjApp.Quit();
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjApp);
+            ReleaseComObject(ObjApp);
             resultCls.IsResult = true;
             return resultCls;
         }
@@ -1109,21 +1152,32 @@ namespace SELTARIA.COMN
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             //終了時にはオブジェクトごと解放しないとファイルが閉じない等の不具合が発生することがある。
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjSheet);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjSheets);
+            ReleaseComObject(ObjSheet);
+            ReleaseComObject(ObjSheets);
 
             // Close saves the workbook to fileName first, with no routing, before the references
             // are released.
             this.ObjBook.Close(true, fileName, false);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjBook);
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjBooks);
+            ReleaseComObject(ObjBook);
+            ReleaseComObject(ObjBooks);
 
             ObjApp.Quit();
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(ObjApp);
+            ReleaseComObject(ObjApp);
             resultCls.IsResult = true;
             return resultCls;
         }
 
         #endregion ファイルの保存、印刷、表示
+
+        /// <summary>
+        /// COMオブジェクトの場合のみ開放する
+        /// </summary>
+        private static void ReleaseComObject(object obj)
+        {
+            if (Marshal.IsComObject(obj))
+            {
+                Marshal.ReleaseComObject(obj);
+            }
+        }
     }
 }
