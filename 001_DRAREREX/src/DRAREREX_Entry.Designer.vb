@@ -117,7 +117,6 @@ Partial Class DRAREREX_Entry
         Me.Button8.TabIndex = 58
         Me.Button8.Text = "請求書ファイル出力画面"
         Me.Button8.UseVisualStyleBackColor = True
-        Me.Button8.Visible = False
         '
         'Label0
         '
@@ -139,7 +138,6 @@ Partial Class DRAREREX_Entry
         Me.Button7.TabIndex = 56
         Me.Button7.Text = "請求書印刷画面"
         Me.Button7.UseVisualStyleBackColor = True
-        Me.Button7.Visible = False
         '
         'Button6
         '
@@ -149,7 +147,6 @@ Partial Class DRAREREX_Entry
         Me.Button6.TabIndex = 55
         Me.Button6.Text = "請求書一覧表画面"
         Me.Button6.UseVisualStyleBackColor = True
-        Me.Button6.Visible = False
         '
         'Button5
         '
@@ -159,7 +156,6 @@ Partial Class DRAREREX_Entry
         Me.Button5.TabIndex = 54
         Me.Button5.Text = "請求書入力画面"
         Me.Button5.UseVisualStyleBackColor = True
-        Me.Button5.Visible = False
         '
         'Panel2
         '
