@@ -71,6 +71,7 @@ Public Class DRAREREX_Entry
                 Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)           ' 過去入力ゲームの情報を読込
 
                 Call Set_WkTblToTextBox()                                       ' FESD001からTextBoxにセット
+                sw_Gam = 1
 
                 ' Row 0 has no earlier row to go back to.
                 If CommFESD001.Tbl_PosRow <= 0 Then
