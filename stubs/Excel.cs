@@ -360,7 +360,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public object HorizontalAlignment
         {
-            get { return null; }
             set
             {
                 int v = Convert.ToInt32(value);
@@ -372,7 +371,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public object VerticalAlignment
         {
-            get { return null; }
             set
             {
                 int v = Convert.ToInt32(value);
@@ -384,7 +382,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public object RowHeight
         {
-            get { return Row(Row1, false)?.HeightInPoints ?? S.DefaultRowHeightInPoints; }
             set
             {
                 for (int r = Row1; r <= Row2; r++) { Row(r, true).HeightInPoints = Convert.ToSingle(value); }
@@ -393,7 +390,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public object ColumnWidth
         {
-            get { return S.GetColumnWidth(Col1 - 1) / 256.0; }
             set
             {
                 for (int c = Col1; c <= Col2; c++) { S.SetColumnWidth(c - 1, (int)(Convert.ToDouble(value) * 256)); }
@@ -615,7 +611,6 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>Draws thin borders on all four sides of each cell in an OLE (BGR) colour.</summary>
         public object Color
         {
-            get { return null; }
             set
             {
                 range.Restyle(st =>
@@ -635,7 +630,6 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>Fills each cell solid in an OLE (BGR) colour.</summary>
         public object Color
         {
-            get { return null; }
             set { range.Restyle(st => Paint.Set(range.Sheet.Book.Book, st, Convert.ToInt32(value), false)); }
         }
     }
@@ -681,7 +675,6 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>An OLE (BGR) colour; the .xls format keeps no tab colour.</summary>
         public object Color
         {
-            get { return null; }
             set
             {
                 if (sheet.Sheet is XSSFSheet x) { x.TabColor = new XSSFColor(Paint.Rgb(Convert.ToInt32(value))); }
