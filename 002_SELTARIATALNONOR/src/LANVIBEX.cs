@@ -874,11 +874,12 @@ namespace SELTARIA.TALNONOR
 
                 // Fiscal years start in April. January to March belong to the previous year. For
                 // example, a treatment month of 2020/02 gives fiscal year 2019, printed in era
-                // form.
+                // form. The era is that of the fiscal year's first day, 1 April.
                 if ((1 <= d_StartDateTime.Month) && (3 >= d_StartDateTime.Month))
                 {
                     d_StartDateTime = d_StartDateTime.AddYears(-1);
                 }
+                d_StartDateTime = new DateTime(d_StartDateTime.Year, 4, 1);
 
                 // "g y 年度" prints the era name and an unpadded year with spaces, for printed
                 // forms.
@@ -922,6 +923,7 @@ namespace SELTARIA.TALNONOR
                 {
                     d_StartDateTime = d_StartDateTime.AddYears(-1);
                 }
+                d_StartDateTime = new DateTime(d_StartDateTime.Year, 4, 1);
 
                 // Substring(0, 3) keeps only the era digit and the two-digit year of the GYYMM.
                 return FromSeirekiNengetuToGYYMM(d_StartDateTime.ToString("yyyy/MM")).Substring(0, 3);
@@ -1622,14 +1624,15 @@ namespace SELTARIA.TALNONOR
         /// <summary>
         /// Western date range for each era, in YYYYMMDD, indexed by the era digit. Row 0 is a
         /// placeholder so the era number can be used directly as the index. Both ends are compared
-        /// inclusively, so a boundary day is accepted for both neighbouring eras. An era digit
+        /// inclusively, so a boundary day is accepted for both neighbouring eras where it really was shared
+        /// (1912-07-30, 1926-12-25); Heisei ran from 1989-01-08 to 2019-04-30. An era digit
         /// beyond the last row throws IndexOutOfRange, which isValidDate turns into false.
         /// </summary>
         private static string[,] LSTYMD = { { "0", "0" },
                                       { "0", "19120730" },
                                       { "19120730", "19261225" },
                                       { "19261225", "19890107" },
-                                      { "19890107", "20190501" },
+                                      { "19890108", "20190430" },
                                       { "20190501", "99999999"} };
 
         /// <summary>
@@ -1639,7 +1642,7 @@ namespace SELTARIA.TALNONOR
                                       { "0", "191207" },
                                       { "191207", "192612" },
                                       { "192612", "198901" },
-                                      { "198901", "201905" },
+                                      { "198901", "201904" },
                                       { "201905", "999999"} };
 
         /// <summary>

@@ -64,6 +64,11 @@ namespace SELTARIA.TALNONOR.Tests
             Assert.Equal("平成 31 年度", LanviBex.GetWarekiNend("50204"));
             Assert.Equal("令和 2 年度", LanviBex.GetWarekiNend("50205"));
             Assert.Equal("431", LanviBex.GetGYYNend("50204"));
+            // 年度の元号は4月1日のもの
+            Assert.Equal("平成 1 年度", LanviBex.GetWarekiNend("40202"));
+            Assert.Equal("401", LanviBex.GetGYYNend("40202"));
+            Assert.Equal("平成 31 年度", LanviBex.GetWarekiNend("50107"));
+            Assert.Equal("令和 7 年度", LanviBex.GetWarekiNend("50803"));
         }
 
         // 14: 印刷用の表記
@@ -120,7 +125,11 @@ namespace SELTARIA.TALNONOR.Tests
             Assert.False(LanviBex.isValidDateYMD("5010430"));
             Assert.False(LanviBex.isValidDateYMD("4310601"));
             Assert.False(LanviBex.isValidDateYM("43106"));
-            Assert.True(LanviBex.isValidDateYM("43105"));
+            Assert.False(LanviBex.isValidDateYM("43105"));
+            Assert.True(LanviBex.isValidDateYM("43104"));
+            Assert.False(LanviBex.isValidDateYMD("4010107"));
+            Assert.True(LanviBex.isValidDateYMD("4010108"));
+            Assert.False(LanviBex.isValidDateYMD("4310501"));
             Assert.Equal("4310430", LanviBex.FromYYYYMMDDToGYYMMDD("20190430"));
             Assert.Equal("6401", LanviBex.AddMonth("36312", 1).Substring(1));
         }
