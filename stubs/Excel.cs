@@ -34,45 +34,38 @@ namespace Microsoft.Office.Interop.Excel
 
     public class Application
     {
-        internal Workbook ActiveWorkbook;
-        public Application() { Workbooks = new Workbooks(this); }
+        public Application() { Workbooks = new Workbooks(); }
         public Workbooks Workbooks { get; }
         public string Version { get { return "16.0"; } }
         public bool DisplayAlerts { get; set; }
         public bool Visible { get; set; }
         public bool UserControl { get; set; }
-        /// <summary>Addresses resolve against the active sheet, as in Excel.</summary>
-        public RangeIndexer Range { get { return new RangeIndexer(ActiveWorkbook.Sheets[ActiveWorkbook.Book.ActiveSheetIndex + 1] as Worksheet); } }
-        public void Quit() { ActiveWorkbook = null; }
+        public void Quit() { }
     }
 
     public class Workbooks
     {
-        private readonly Application app;
-        internal Workbooks(Application app) { this.app = app; }
+        internal Workbooks() { }
 
         public Workbook Open(string Filename, object UpdateLinks, object ReadOnly, object Format, object Password,
             object WriteResPassword, object IgnoreReadOnlyRecommended, object Origin, object Delimiter, object Editable,
             object Notify, object Converter, object AddToMru, object Local, object CorruptLoad)
         {
-            IWorkbook book = WorkbookFactory.Create(new MemoryStream(File.ReadAllBytes(Filename)));
-            bool macro = Path.GetExtension(Filename).ToLower() == ".xlsm";
-            return app.ActiveWorkbook = new Workbook(book, macro);
+            return new Workbook(WorkbookFactory.Create(new MemoryStream(File.ReadAllBytes(Filename))));
         }
 
         public Workbook Add(object Template)
         {
             IWorkbook book = new XSSFWorkbook();
             book.CreateSheet("Sheet1");
-            return app.ActiveWorkbook = new Workbook(book, false);
+            return new Workbook(book);
         }
     }
 
     public class Workbook
     {
-        internal IWorkbook Book;
-        private bool macro;
-        internal Workbook(IWorkbook book, bool macro) { Book = book; this.macro = macro; }
+        internal readonly IWorkbook Book;
+        internal Workbook(IWorkbook book) { Book = book; }
         public Sheets Sheets { get { return new Sheets(this); } }
         public Sheets Worksheets { get { return new Sheets(this); } }
 
@@ -80,7 +73,9 @@ namespace Microsoft.Office.Interop.Excel
             object ReadOnlyRecommended, object CreateBackup, XlSaveAsAccessMode AccessMode, object ConflictResolution,
             object AddToMru, object TextCodepage, object TextVisualLayout, object Local)
         {
+            // The book stays the one in use, as in Excel: another file family gets a converted copy.
             string path = (string)Filename;
+            IWorkbook output;
             switch ((XlFileFormat)FileFormat)
             {
                 case XlFileFormat.xlCSV:
@@ -90,18 +85,18 @@ namespace Microsoft.Office.Interop.Excel
                     WriteText(path, "\t", Encoding.Unicode);
                     return;
                 case XlFileFormat.xlOpenXMLWorkbook:
-                    if (!(Book is XSSFWorkbook) || macro) { Book = CopyBook(Book, new XSSFWorkbook()); macro = false; }
-                    break;
                 case XlFileFormat.xlOpenXMLWorkbookMacroEnabled:
-                    if (!(Book is XSSFWorkbook) || !macro) { Book = CopyBook(Book, new XSSFWorkbook(XSSFWorkbookType.XLSM)); macro = true; }
+                    XSSFWorkbook x = Book as XSSFWorkbook ?? (XSSFWorkbook)CopyBook(Book, new XSSFWorkbook());
+                    x.WorkbookType = (XlFileFormat)FileFormat == XlFileFormat.xlOpenXMLWorkbook ? XSSFWorkbookType.XLSX : XSSFWorkbookType.XLSM;
+                    output = x;
                     break;
                 default:
-                    if (!(Book is HSSFWorkbook)) { Book = CopyBook(Book, new HSSFWorkbook()); }
+                    output = Book is HSSFWorkbook ? Book : CopyBook(Book, new HSSFWorkbook());
                     break;
             }
             using (FileStream fs = new FileStream(path, FileMode.Create, FileAccess.Write))
             {
-                Book.Write(fs, true);
+                output.Write(fs, true);
             }
         }
 
@@ -126,16 +121,22 @@ namespace Microsoft.Office.Interop.Excel
             {
                 IRow row = sheet.GetRow(r);
                 int last = row == null ? 0 : Math.Max((int)row.LastCellNum, 0);
-                sb.Append(string.Join(separator, Enumerable.Range(0, last).Select(c => formatter.FormatCellValue(row.GetCell(c)))));
+                sb.Append(string.Join(separator, Enumerable.Range(0, last).Select(c => Quote(formatter.FormatCellValue(row.GetCell(c)), separator))));
                 sb.Append("\r\n");
             }
             File.WriteAllText(path, sb.ToString(), encoding);
         }
 
+        /// <summary>In csv a value holding a comma, a quote or a line break is quoted and its quotes doubled, as Excel does.</summary>
+        private static string Quote(string text, string separator)
+        {
+            return separator == "," && text.IndexOfAny(new[] { ',', '"', '\n' }) >= 0 ? "\"" + text.Replace("\"", "\"\"") + "\"" : text;
+        }
+
         /// <summary>
         /// Rebuilds a workbook in another file family: values, formulas, row heights, column
-        /// widths, merged cells and page breaks. Styles follow where NPOI can clone them (within one
-        /// family).
+        /// widths, merged cells, page breaks, the tab colour into .xls, and the formats that
+        /// ExcelInfo sets (alignment, border and fill, in the nearest palette colour for .xls).
         /// </summary>
         private static IWorkbook CopyBook(IWorkbook src, IWorkbook dst)
         {
@@ -156,9 +157,7 @@ namespace Microsoft.Office.Interop.Excel
                         Range.CopyCell(c, dc);
                         if (!styles.ContainsKey(c.CellStyle.Index))
                         {
-                            ICellStyle st = dst.CreateCellStyle();
-                            try { st.CloneStyleFrom(c.CellStyle); } catch (ArgumentException) { }
-                            styles[c.CellStyle.Index] = st;
+                            styles[c.CellStyle.Index] = CopyStyle(src, c.CellStyle, dst);
                         }
                         dc.CellStyle = styles[c.CellStyle.Index];
                     }
@@ -175,9 +174,25 @@ namespace Microsoft.Office.Interop.Excel
                 {
                     d.SetRowBreak(b);
                 }
+                if (s is XSSFSheet xs && xs.TabColor != null && d is HSSFSheet)
+                {
+                    d.TabColorIndex = Paint.Index(dst, xs.TabColor.RGB);
+                }
             }
             dst.SetActiveSheet(src.ActiveSheetIndex);
             return dst;
+        }
+
+        private static ICellStyle CopyStyle(IWorkbook src, ICellStyle s, IWorkbook dst)
+        {
+            ICellStyle d = dst.CreateCellStyle();
+            d.Alignment = s.Alignment;
+            d.VerticalAlignment = s.VerticalAlignment;
+            d.BorderTop = s.BorderTop; d.BorderBottom = s.BorderBottom; d.BorderLeft = s.BorderLeft; d.BorderRight = s.BorderRight;
+            byte[] line = Paint.RgbOf(src, s, true), fill = Paint.RgbOf(src, s, false);
+            if (line != null && s.BorderTop != BorderStyle.None) { Paint.Set(dst, d, line, true); }
+            if (fill != null && s.FillPattern == FillPattern.SolidForeground) { Paint.Set(dst, d, fill, false); }
+            return d;
         }
     }
 
@@ -312,29 +327,12 @@ namespace Microsoft.Office.Interop.Excel
         private bool WholeRows { get { return Col1 == 1 && Col2 == Sheet.MaxCol; } }
         private bool WholeColumns { get { return Row1 == 1 && Row2 == Sheet.MaxRow; } }
 
-        /// <summary>
-        /// A cell counted from this range's top-left. With the column missing, the row is taken
-        /// as a running cell index across the rows; with the row missing, the column is taken as
-        /// the row of the first column.
-        /// </summary>
+        /// <summary>A cell counted from this range's top-left.</summary>
         public object this[object RowIndex, object ColumnIndex]
         {
             get
             {
-                int r, c;
-                if (ColumnIndex == Type.Missing)
-                {
-                    int n = Convert.ToInt32(RowIndex) - 1, width = Col2 - Col1 + 1;
-                    r = n / width + 1; c = n % width + 1;
-                }
-                else if (RowIndex == Type.Missing)
-                {
-                    r = Convert.ToInt32(ColumnIndex); c = 1;
-                }
-                else
-                {
-                    r = Convert.ToInt32(RowIndex); c = Convert.ToInt32(ColumnIndex);
-                }
+                int r = Convert.ToInt32(RowIndex), c = Convert.ToInt32(ColumnIndex);
                 return new Range(Sheet, Row1 + r - 1, Col1 + c - 1, Row1 + r - 1, Col1 + c - 1);
             }
         }
@@ -616,7 +614,7 @@ namespace Microsoft.Office.Interop.Excel
                 range.Restyle(st =>
                 {
                     st.BorderTop = st.BorderBottom = st.BorderLeft = st.BorderRight = BorderStyle.Thin;
-                    Paint.Set(range.Sheet.Book.Book, st, Convert.ToInt32(value), true);
+                    Paint.Set(range.Sheet.Book.Book, st, Paint.Rgb(Convert.ToInt32(value)), true);
                 });
             }
         }
@@ -630,7 +628,7 @@ namespace Microsoft.Office.Interop.Excel
         /// <summary>Fills each cell solid in an OLE (BGR) colour.</summary>
         public object Color
         {
-            set { range.Restyle(st => Paint.Set(range.Sheet.Book.Book, st, Convert.ToInt32(value), false)); }
+            set { range.Restyle(st => Paint.Set(range.Sheet.Book.Book, st, Paint.Rgb(Convert.ToInt32(value)), false)); }
         }
     }
 
@@ -641,9 +639,21 @@ namespace Microsoft.Office.Interop.Excel
             return new byte[] { (byte)(ole & 0xFF), (byte)((ole >> 8) & 0xFF), (byte)((ole >> 16) & 0xFF) };
         }
 
-        internal static void Set(IWorkbook book, ICellStyle st, int ole, bool border)
+        /// <summary>The nearest colour of an .xls book's palette.</summary>
+        internal static short Index(IWorkbook book, byte[] rgb)
         {
-            byte[] rgb = Rgb(ole);
+            return ((HSSFWorkbook)book).GetCustomPalette().FindSimilarColor(rgb[0], rgb[1], rgb[2]).Indexed;
+        }
+
+        /// <summary>A style's top border or fill colour as RGB; null where it has none.</summary>
+        internal static byte[] RgbOf(IWorkbook book, ICellStyle st, bool border)
+        {
+            if (st is XSSFCellStyle x) { return (border ? x.TopBorderXSSFColor : x.FillForegroundXSSFColor)?.RGB; }
+            return ((HSSFWorkbook)book).GetCustomPalette().GetColor(border ? st.TopBorderColor : st.FillForegroundColor)?.RGB;
+        }
+
+        internal static void Set(IWorkbook book, ICellStyle st, byte[] rgb, bool border)
+        {
             if (st is XSSFCellStyle x)
             {
                 XSSFColor color = new XSSFColor(rgb);
@@ -659,7 +669,7 @@ namespace Microsoft.Office.Interop.Excel
             }
             else
             {
-                short index = ((HSSFWorkbook)book).GetCustomPalette().FindSimilarColor(rgb[0], rgb[1], rgb[2]).Indexed;
+                short index = Index(book, rgb);
                 if (border) { st.TopBorderColor = st.BottomBorderColor = st.LeftBorderColor = st.RightBorderColor = index; }
                 else { st.FillForegroundColor = index; }
             }
@@ -672,12 +682,14 @@ namespace Microsoft.Office.Interop.Excel
         private readonly Worksheet sheet;
         internal Tab(Worksheet sheet) { this.sheet = sheet; }
 
-        /// <summary>An OLE (BGR) colour; the .xls format keeps no tab colour.</summary>
+        /// <summary>An OLE (BGR) colour; .xls takes the nearest palette colour.</summary>
         public object Color
         {
             set
             {
-                if (sheet.Sheet is XSSFSheet x) { x.TabColor = new XSSFColor(Paint.Rgb(Convert.ToInt32(value))); }
+                byte[] rgb = Paint.Rgb(Convert.ToInt32(value));
+                if (sheet.Sheet is XSSFSheet x) { x.TabColor = new XSSFColor(rgb); }
+                else { sheet.Sheet.TabColorIndex = Paint.Index(sheet.Book.Book, rgb); }
             }
         }
     }

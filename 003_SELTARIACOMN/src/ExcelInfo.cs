@@ -379,9 +379,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // Application.Range resolves the addresses against the active sheet, not
-                // necessarily ObjSheet, so the sheet that should be merged has to be active first.
-                this.Range = (Excel.Range)this.ObjApp.Range[startCell, endCell];
+                this.Range = (Excel.Range)this.ObjSheet.Range[startCell, endCell];
                 this.Range.Cells.Merge(Type.Missing);
                 switch (position)
                 {
@@ -417,13 +415,11 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // This overload stores the cell in Range1, not Range, so SetCellColor and the
-                // other Range-based calls do not see this selection.
-                this.Range1 = (Excel.Range)ObjSheet.Cells[row, col]; //ここで選択対象のセルを決める
+                this.Range = (Excel.Range)ObjSheet.Cells[row, col]; //ここで選択対象のセルを決める
                 // The sheet is selected before the cell because Range.Select fails when its sheet
                 // is not active.
                 ObjSheet.Select(System.Reflection.Missing.Value);
-                this.Range1.Select();
+                this.Range.Select();
                 resultCls.IsResult = true;
             }
             catch (Exception e)
@@ -442,10 +438,9 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // This also resolves against the active sheet. On failure the catch leaves Range
-                // unchanged, so a following color or alignment call acts on whatever Range held
-                // before.
-                this.Range = (Excel.Range)this.ObjApp.Range[cellName]; //セル名で選択する
+                // On failure the catch leaves Range unchanged, so a following color or alignment
+                // call acts on whatever Range held before.
+                this.Range = (Excel.Range)this.ObjSheet.Range[cellName]; //セル名で選択する
                 ObjSheet.Select(System.Reflection.Missing.Value);
                 this.Range.Select();
                 resultCls.IsResult = true;
@@ -565,10 +560,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // Passing Missing as the column makes the indexer take the row argument as a
-                // running cell index, not a row number, so the row autofitted may differ from
-                // "row" for values above the column count.
-                this.Range = (Excel.Range)this.ObjSheet.Cells[row, System.Type.Missing] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[row, 1] as Excel.Range;
                 this.Range.EntireRow.AutoFit();
                 resultCls.IsResult = true;
             }
@@ -678,9 +670,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // With Missing as the row, "col" is passed as the row argument, so this resolves
-                // to a cell in row "col" of column A, not to column "col".
-                this.Range = (Excel.Range)this.ObjSheet.Cells[System.Type.Missing, col] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[1, col] as Excel.Range;
                 this.Range.EntireColumn.AutoFit();
                 resultCls.IsResult = true;
             }
@@ -872,8 +862,8 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // IsResult is never set to true here, so callers see false even after success.
                 ObjSheet.Tab.Color = ColorTranslator.ToOle(Color.FromArgb(color.R, color.G, color.B));
+                resultCls.IsResult = true;
             }
             catch (Exception e)
             {

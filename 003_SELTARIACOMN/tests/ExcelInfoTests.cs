@@ -41,7 +41,13 @@ namespace SELTARIA.COMN.Tests
         {
             ExcelInfo opened = new ExcelInfo(TwoSheetBook(), "二");
             Assert.Equal("second", opened.GetCellData(1, 1).Value);
-            opened.ExcelClose();
+            // セル名も開いたシートで解決する
+            Assert.Equal("second", opened.GetCellData("A1").Value);
+            Assert.True(opened.CellsMerge("A1", "B1", HorizontalAlign.Left).IsResult);
+            opened.ExcelClose(PathOf("merged.xlsx"));
+            IWorkbook merged = Load(PathOf("merged.xlsx"));
+            Assert.Equal(0, merged.GetSheet("一").NumMergedRegions);
+            Assert.Equal("A1:B1", merged.GetSheet("二").GetMergedRegion(0).FormatAsString());
 
             ExcelInfo unknown = new ExcelInfo(PathOf("in.xlsx"), "無い");
             Assert.Equal("first", unknown.GetCellData(1, 1).Value);
@@ -85,6 +91,8 @@ namespace SELTARIA.COMN.Tests
             xls.SetCellColor("A2", Color.Red);
             xls.SelectExcelCell("B2");
             Assert.True(xls.SetBorderColor(Color.Blue).IsResult);
+            xls.SelectExcelCell(3, 1);
+            Assert.True(xls.SetCellColor(Color.Lime).IsResult);
             string path = PathOf("format.xlsx");
             xls.FileSave(path, false);
 
@@ -98,6 +106,7 @@ namespace SELTARIA.COMN.Tests
             XSSFCellStyle border = (XSSFCellStyle)sheet.GetRow(1).GetCell(1).CellStyle;
             Assert.Equal(BorderStyle.Thin, border.BorderTop);
             Assert.Equal(new byte[] { 0, 0, 255 }, border.TopBorderXSSFColor.RGB);
+            Assert.Equal(new byte[] { 0, 255, 0 }, ((XSSFCellStyle)sheet.GetRow(2).GetCell(0).CellStyle).FillForegroundXSSFColor.RGB);
         }
 
         // 20: 行・列（挿入、高さ・幅、自動調整、行コピー、行削除）
@@ -113,11 +122,11 @@ namespace SELTARIA.COMN.Tests
             xls.SelectExcelCell("B1");
             Assert.True(xls.AddColumn().IsResult);
             xls.RowHeight(3, 30);
-            xls.RowHeight(1, 40);
+            xls.RowHeight(4, 40);
             xls.ColumWidth(4, 20);
-            xls.SetData("a long line of plain text written here", 5, 1);
-            Assert.True(xls.ColWidthAuto(1).IsResult);
-            Assert.True(xls.RowHeightAuto(1).IsResult);
+            xls.SetData("a long line of plain text written here", 5, 7);
+            Assert.True(xls.ColWidthAuto(7).IsResult);
+            Assert.True(xls.RowHeightAuto(4).IsResult);
 
             xls.SetData("copy", 6, 2);
             Assert.True(xls.CopyRows("B6:D6", "B8:D8").IsResult);
@@ -131,9 +140,9 @@ namespace SELTARIA.COMN.Tests
             Assert.Equal("r2", sheet.GetRow(2).GetCell(0).StringCellValue);
             Assert.Equal("c2", sheet.GetRow(0).GetCell(2).StringCellValue);
             Assert.Equal(30f, sheet.GetRow(2).HeightInPoints);
-            Assert.Equal(sheet.DefaultRowHeightInPoints, sheet.GetRow(0).HeightInPoints);
+            Assert.Equal(sheet.DefaultRowHeightInPoints, sheet.GetRow(3).HeightInPoints);
             Assert.Equal(20 * 256, sheet.GetColumnWidth(3));
-            Assert.True(sheet.GetColumnWidth(0) > 20 * 256);
+            Assert.True(sheet.GetColumnWidth(6) > 20 * 256);
             Assert.Equal("tail", sheet.GetRow(7).GetCell(0).StringCellValue);
 
             xls = new ExcelInfo(path, "Sheet1");
@@ -157,7 +166,7 @@ namespace SELTARIA.COMN.Tests
             Assert.True(xls.SheetNew("写し").IsResult);
             Assert.Equal("base", xls.GetCellData(1, 1).Value);
             Assert.True(xls.SheetNameChange("改名").IsResult);
-            xls.SetSheetTabColor(Color.Green);
+            Assert.True(xls.SetSheetTabColor(Color.Green).IsResult);
             Assert.True(xls.AddPage(5).IsResult);
             string png = PathOf("p.png");
             new Bitmap(4, 4).Save(png, System.Drawing.Imaging.ImageFormat.Png);
@@ -182,17 +191,39 @@ namespace SELTARIA.COMN.Tests
             xls.SetData("名前", 1, 1);
             xls.SetData("12", 1, 2);
             xls.SetData("x", 2, 2);
+            xls.SetCellHorizontalAlignment("B1", HorizontalAlign.Right);
+            xls.SetCellColor("B1", Color.Red);
+            xls.SelectExcelCell(1, 2);
+            xls.SetBorderColor(Color.Blue);
+            xls.SetSheetTabColor(Color.Green);
+            string png = PathOf("p.png");
+            new Bitmap(4, 4).Save(png, System.Drawing.Imaging.ImageFormat.Png);
+            xls.SetImageDataFunction(png, 3, 3, 30, 30);
             foreach (string ext in new[] { ".xlsx", ".xls", ".xlsm" })
             {
+                // 別形式で保存した後も同じブックに書き続ける
+                xls.SetData(ext, 2, 1);
                 Assert.True(xls.FileSave(PathOf("out" + ext.ToUpper())).IsResult);
                 IWorkbook wb = Load(PathOf("out" + ext));
-                Assert.Equal("名前", wb.GetSheetAt(0).GetRow(0).GetCell(0).StringCellValue);
+                Assert.Equal(ext, wb.GetSheetAt(0).GetRow(1).GetCell(0).StringCellValue);
                 Assert.Equal(ext == ".xls", wb is HSSFWorkbook);
             }
-            Assert.True(xls.FileSave(PathOf("out.csv"), false).IsResult);
-            Assert.Equal("名前,12\r\n,x\r\n", File.ReadAllText(PathOf("out.csv"), Encoding.GetEncoding("shift_jis")));
+            XSSFWorkbook xlsm = (XSSFWorkbook)Load(PathOf("out.xlsm"));
+            Assert.Single(xlsm.GetAllPictures());
+            Assert.Equal(new byte[] { 0, 128, 0 }, ((XSSFSheet)xlsm.GetSheetAt(0)).TabColor.RGB);
+            HSSFWorkbook old = (HSSFWorkbook)Load(PathOf("out.xls"));
+            ICellStyle b1 = old.GetSheetAt(0).GetRow(0).GetCell(1).CellStyle;
+            Assert.Equal(NPOI.SS.UserModel.HorizontalAlignment.Right, b1.Alignment);
+            Assert.Equal(new byte[] { 255, 0, 0 }, old.GetCustomPalette().GetColor(b1.FillForegroundColor).RGB);
+            Assert.Equal(BorderStyle.Thin, b1.BorderLeft);
+            Assert.Equal(new byte[] { 0, 0, 255 }, old.GetCustomPalette().GetColor(b1.BottomBorderColor).RGB);
+            Assert.Equal(new byte[] { 0, 128, 0 }, old.GetCustomPalette().GetColor(old.GetSheetAt(0).TabColorIndex).RGB);
+
             Assert.True(xls.FileSave(PathOf("out.txt"), false).IsResult);
-            Assert.Equal("名前\t12\r\n\tx\r\n", File.ReadAllText(PathOf("out.txt"), Encoding.Unicode));
+            Assert.Equal("名前\t12\r\n.xlsm\tx\r\n", File.ReadAllText(PathOf("out.txt"), Encoding.Unicode));
+            xls.SetData("a,\"b", 2, 1);
+            Assert.True(xls.FileSave(PathOf("out.csv"), false).IsResult);
+            Assert.Equal("名前,12\r\n\"a,\"\"b\",x\r\n", File.ReadAllText(PathOf("out.csv"), Encoding.GetEncoding("shift_jis")));
             Assert.False(xls.FileSave(PathOf("out.pdf"), false).IsResult);
 
             TextWriter stdout = Console.Out;
