@@ -296,22 +296,19 @@ Module Comm_FESD001
             Tbl.Columns.Add("備考", GetType(String))
 
             Try
-                ' Clearing happens before the file is read. If reading throws, the shared table is
-                ' left empty and the counters are zero, because the swap at the end is never
-                ' reached.
-                Tbl_FESD001.Clear()
-                Tbl_MaxRow = 0
-                Tbl_PosRow = 0
-
                 If System.IO.File.Exists(FilePath) Then
                     ' Shift-JIS here must match the writer's encoding. Otherwise Japanese text
                     ' changes on every load and save round trip.
-                    Using sr As System.IO.StreamReader = New System.IO.StreamReader(FilePath, System.Text.Encoding.GetEncoding("shift_jis"))
-                        Do While sr.Peek() >= 0
-                            ' The split is a plain comma split with no quoting. Each line needs at
-                            ' least 24 fields: a blank line or a short line raises
-                            ' IndexOutOfRangeException, and fields past the 24th are dropped.
-                            datas = sr.ReadLine().Split(","c)
+                    Using sr As New FileIO.TextFieldParser(FilePath, System.Text.Encoding.GetEncoding("shift_jis"))
+                        sr.SetDelimiters(",")
+                        sr.HasFieldsEnclosedInQuotes = True
+                        sr.TrimWhiteSpace = False
+                        Do While Not sr.EndOfData
+                            ' A field in double quotes may hold commas and line breaks, as
+                            ' Write_FESD001File writes them. Each record needs at least 24 fields:
+                            ' a short one raises IndexOutOfRangeException, fields past the 24th are
+                            ' dropped, and blank lines are skipped.
+                            datas = sr.ReadFields()
                             Tbl.Rows.Add(
                                 datas(0), datas(1), datas(2), datas(3), datas(4), datas(5), datas(6), datas(7), datas(8), datas(9), datas(10),
                                 datas(11), datas(12), datas(13), datas(14), datas(15), datas(16), datas(17), datas(18), datas(19), datas(20),
@@ -319,10 +316,15 @@ Module Comm_FESD001
                             )
                         Loop
                     End Using
-                    ' This is a snapshot of the count at load time. Get_RowCnt reads the live
-                    ' count.
-                    Tbl_MaxRow = Tbl.Rows.Count
                 End If
+
+                ' Clearing happens only after the file has been read. If reading throws, the
+                ' shared table and the counters keep what they held.
+                Tbl_FESD001.Clear()
+                ' This is a snapshot of the count at load time. Get_RowCnt reads the live
+                ' count.
+                Tbl_MaxRow = Tbl.Rows.Count
+                Tbl_PosRow = 0
 
                 Tbl_FESD001 = Tbl
             Catch ex As Exception
@@ -470,37 +472,34 @@ Module Comm_FESD001
                     ' Resetting the length reuses one buffer for every row, so each line starts
                     ' empty.
                     sb.Length = 0
-                    sb.Append(row("都道府県").ToString + ",")
-                    sb.Append(row("点数表").ToString + ",")
-                    sb.Append(row("医療機関番号").ToString + ",")
-                    sb.Append(row("診療年月").ToString + ",")
-                    sb.Append(row("一般後期区分").ToString + ",")
-                    sb.Append(row("本人家族入外区分").ToString + ",")
-                    sb.Append(row("福祉医療費負担者番号").ToString + ",")
-                    sb.Append(row("福祉医療費受給者番号").ToString + ",")
-                    sb.Append(row("性別").ToString + ",")
-                    sb.Append(row("生年月日").ToString + ",")
-                    sb.Append(row("保険者番号").ToString + ",")
-                    sb.Append(row("給付割合").ToString + ",")
-                    sb.Append(row("診療日数").ToString + ",")
-                    sb.Append(row("福祉医療費請求点数").ToString + ",")
-                    sb.Append(row("福祉医療費請求額").ToString + ",")
-                    sb.Append(row("一部負担金").ToString + ",")
-                    sb.Append(row("特殊区分").ToString + ",")
-                    sb.Append(row("入院年月日").ToString + ",")
-                    sb.Append(row("氏名").ToString + ",")
-                    sb.Append(row("被保険者証・記号").ToString + ",")
-                    sb.Append(row("被保険者証・番号").ToString + ",")
-                    sb.Append(row("公費負担者番号").ToString + ",")
-                    sb.Append(row("公費対象点数").ToString + ",")
+                    sb.Append(Csv_Field(row("都道府県").ToString) + ",")
+                    sb.Append(Csv_Field(row("点数表").ToString) + ",")
+                    sb.Append(Csv_Field(row("医療機関番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("診療年月").ToString) + ",")
+                    sb.Append(Csv_Field(row("一般後期区分").ToString) + ",")
+                    sb.Append(Csv_Field(row("本人家族入外区分").ToString) + ",")
+                    sb.Append(Csv_Field(row("福祉医療費負担者番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("福祉医療費受給者番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("性別").ToString) + ",")
+                    sb.Append(Csv_Field(row("生年月日").ToString) + ",")
+                    sb.Append(Csv_Field(row("保険者番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("給付割合").ToString) + ",")
+                    sb.Append(Csv_Field(row("診療日数").ToString) + ",")
+                    sb.Append(Csv_Field(row("福祉医療費請求点数").ToString) + ",")
+                    sb.Append(Csv_Field(row("福祉医療費請求額").ToString) + ",")
+                    sb.Append(Csv_Field(row("一部負担金").ToString) + ",")
+                    sb.Append(Csv_Field(row("特殊区分").ToString) + ",")
+                    sb.Append(Csv_Field(row("入院年月日").ToString) + ",")
+                    sb.Append(Csv_Field(row("氏名").ToString) + ",")
+                    sb.Append(Csv_Field(row("被保険者証・記号").ToString) + ",")
+                    sb.Append(Csv_Field(row("被保険者証・番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("公費負担者番号").ToString) + ",")
+                    sb.Append(Csv_Field(row("公費対象点数").ToString) + ",")
                     ' The last field has no trailing comma. That makes 23 separators and 24
                     ' fields, which is exactly what the loader indexes.
-                    sb.Append(row("備考").ToString)
+                    sb.Append(Csv_Field(row("備考").ToString))
 
-                    ' Values are written unescaped. For example, a 備考 of "a,b" produces 25 fields,
-                    ' and on reload "b" is dropped. A value containing a line break splits into
-                    ' two lines, and the short second line fails the 24-field read. Every line,
-                    ' including the last, ends in CRLF, so the loader's Peek loop stops without
+                    ' Every line, including the last, ends in CRLF, so the loader stops without
                     ' reading an empty line.
                     sw.Write(sb.ToString & vbCrLf)
                 Next
@@ -512,6 +511,17 @@ Module Comm_FESD001
                 sw.Close()
             End Try
         End Sub
+
+        ''' <summary>
+        ''' A value holding a comma, a double quote or a line break is put in double quotes, with its
+        ''' quotes doubled, so that SetTable_FESD001 reads it back as one field. Others stay as they are.
+        ''' </summary>
+        Private Shared Function Csv_Field(ByVal Value As String) As String
+            If Value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then
+                Return Value
+            End If
+            Return """" & Value.Replace("""", """""") & """"
+        End Function
 
         ''' <summary>
         ''' Returns the current row count, including rows added after load. Tbl_MaxRow holds the

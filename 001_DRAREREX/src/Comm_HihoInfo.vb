@@ -43,8 +43,8 @@ Module Comm_HihoInfo
 
             Dim fso As System.IO.FileStream = Nothing
 
-            ' An error while creating the file is not passed to the caller, unlike the existence
-            ' check above.
+            ' An error while creating the file is passed to the caller, like the existence check
+            ' above.
             Try
                 Try
                     fso = System.IO.File.Create(FilePath)
@@ -57,6 +57,7 @@ Module Comm_HihoInfo
                 If fso IsNot Nothing Then
                     fso.Dispose()
                 End If
+                Throw
             End Try
         End Sub
 
@@ -83,9 +84,6 @@ Module Comm_HihoInfo
             tmpTable.Columns.Add("公費負担者番号", GetType(String))
 
             Try
-                ' If reading fails below, Tbl_HihoInfo is left cleared and not replaced.
-                Tbl_HihoInfo.Clear()
-
                 Using sr As New System.IO.StreamReader(FilePath, System.Text.Encoding.GetEncoding("shift_jis"))
                     Do While sr.Peek() >= 0
                         ' Each line needs at least 12 comma-separated fields, or indexing throws.
@@ -95,6 +93,8 @@ Module Comm_HihoInfo
                     Loop
                 End Using
 
+                ' Cleared only once the whole file has been read, so a failed read keeps the table.
+                Tbl_HihoInfo.Clear()
                 Tbl_HihoInfo = tmpTable
 
                 ' Setting the key throws if the file holds the same number pair twice.

@@ -118,7 +118,10 @@ Module Comm_TFRE
                 End If
                 If Msg <> "" Then
 
+                    ' The image shown before is released once the new one is in place.
+                    Dim Old_Image As Image = obj.Image
                     obj.Image = New Bitmap(fileStream)
+                    If Old_Image IsNot Nothing Then Old_Image.Dispose()
                     obj.ForeColor = Color.Blue
 
                     'ケース分け パラメータ有無で処理分ける
@@ -151,7 +154,10 @@ Module Comm_TFRE
                     Msg = Hash_MsgMst(MsgCode).ToString
                 End If
                 If Msg <> "" Then
+                    ' The image shown before is released once the new one is in place.
+                    Dim Old_Image As Image = obj.Image
                     obj.Image = New Bitmap(fileStream)
+                    If Old_Image IsNot Nothing Then Old_Image.Dispose()
                     obj.ForeColor = Color.Red
                     MidashiLabel.ForeColor = Color.Red
 
@@ -306,7 +312,7 @@ Module Comm_TFRE
                         Return 10 - Int32.Parse(Mid(CStr(Code_Chk1), 2, 1))
                     End If
                 Else
-                    Return 10 - Code_Chk1
+                    Return (10 - Code_Chk1) Mod 10
                 End If
 
             Catch ex As Exception

@@ -105,10 +105,10 @@ Public Class DRAREREX_Change
             End Select
 
             'テキストボックスの文字列のバイト数と最大バイト数-1を比較する
-            If e.KeyChar <> ControlChars.Back Then
-                ' Text does not yet hold the current key, so with MaxLength 5 and four characters
-                ' typed, the fifth key sends Tab to the next control.
-                If Selbox.Length = SelTextBox.MaxLength - 1 Then
+            If e.KeyChar <> ControlChars.Back AndAlso Not e.Handled Then
+                ' Text does not yet hold the current key, which replaces any selected text, so
+                ' with MaxLength 5 and four characters left, an accepted fifth key sends Tab.
+                If Selbox.Length - SelTextBox.SelectionLength = SelTextBox.MaxLength - 1 Then
                     SendKeys.Send("{TAB}")
                 End If
             End If
@@ -376,8 +376,8 @@ Public Class DRAREREX_Change
             ''プログレスバーの表示
             ToolStripProgressBar1.Visible = True
             ToolStripProgressBar1.Minimum = 0
-            ' Maximum is Count - 1 so the last row's index fills the bar.
-            ToolStripProgressBar1.Maximum = CommFESD001.Tbl_FESD001.Rows.Count - 1
+            ' Maximum is Count - 1 so the last row's index fills the bar; a file with no rows gives 0.
+            ToolStripProgressBar1.Maximum = Math.Max(CommFESD001.Tbl_FESD001.Rows.Count - 1, 0)
 
             ''画面を使用不可にする。
             Panel1.Enabled = False

@@ -575,12 +575,13 @@ Public Class DRAREREX_Entry
                     CommTFRE.Mumeric_InputChk(sender, e)
             End Select
             Dim s As String = SendObj.Text
-            ' KeyPress runs before the character is inserted. Length = MaxLength - 1 therefore
-            ' means this key fills the field, and the queued TAB moves on after it. Example:
-            ' TextBox3 has MaxLength 5, so with four digits typed, focus advances on the fifth.
-            ' Backspace is excluded so deleting never jumps away. Changing any MaxLength also
-            ' changes when auto-advance happens.
-            If e.KeyChar <> ControlChars.Back AndAlso s.Length = SendObj.MaxLength - 1 Then '入力文字数が最大値に達した時
+            ' KeyPress runs before the character is inserted, and the key replaces any selected
+            ' text. Length - SelectionLength = MaxLength - 1 therefore means this key fills the
+            ' field, and the queued TAB moves on after it. Example: TextBox3 has MaxLength 5, so
+            ' with four digits typed, focus advances on the fifth. Backspace and rejected keys are
+            ' excluded so they never jump away. Changing any MaxLength also changes when
+            ' auto-advance happens.
+            If e.KeyChar <> ControlChars.Back AndAlso Not e.Handled AndAlso s.Length - SendObj.SelectionLength = SendObj.MaxLength - 1 Then '入力文字数が最大値に達した時
                 '自動的にTABキーを押したことにする
                 SendKeys.Send("{TAB}")
             End If
@@ -603,9 +604,9 @@ Public Class DRAREREX_Entry
                     Call CommTFRE.Mumeric_InputChk_cmb(sender, e)
             End Select
             Dim s As String = SendObj.Text
-            ' Every combo has MaxLength 1, so Length = 0 means the first key typed into an empty
-            ' box moves focus on.
-            If e.KeyChar <> ControlChars.Back AndAlso s.Length = SendObj.MaxLength - 1 Then '入力文字数が最大値に達した時
+            ' Every combo has MaxLength 1, so Length - SelectionLength = 0 means the first accepted
+            ' key typed into an empty box, or over its selected text, moves focus on.
+            If e.KeyChar <> ControlChars.Back AndAlso Not e.Handled AndAlso s.Length - SendObj.SelectionLength = SendObj.MaxLength - 1 Then '入力文字数が最大値に達した時
                 '自動的にTABキーを押したことにする
                 SendKeys.Send("{TAB}")
             End If

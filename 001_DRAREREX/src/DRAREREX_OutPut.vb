@@ -51,7 +51,7 @@ Public Class DRAREREX_OutPut
             Call Comm_TFRE.CommTFRE.Mumeric_InputChk(sender, e)
 
             '最大文字数に達したら自動的に次のコントロールへフォーカスを移す
-            If (e.KeyChar <> ChrW(Keys.Back)) AndAlso (tBox.Text.Length = tBox.MaxLength - 1) Then
+            If (e.KeyChar <> ChrW(Keys.Back)) AndAlso Not e.Handled AndAlso (tBox.Text.Length - tBox.SelectionLength = tBox.MaxLength - 1) Then
                 SendKeys.Send("{TAB}")
             End If
         Catch ex As Exception

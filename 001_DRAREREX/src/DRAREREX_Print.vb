@@ -105,10 +105,11 @@ Public Class DRAREREX_Print
             End Select
 
             '最大文字数に達したら自動的に次のコントロールへフォーカスを移す
-            If (e.KeyChar <> ChrW(Keys.Back)) AndAlso
-               (str_Check.Length = tBox.MaxLength - 1) Then
-                ' Text does not yet include the key being typed. When it holds MaxLength-1
-                ' characters (4 of 5), this keystroke fills the box and focus moves on.
+            If (e.KeyChar <> ChrW(Keys.Back)) AndAlso Not e.Handled AndAlso
+               (str_Check.Length - tBox.SelectionLength = tBox.MaxLength - 1) Then
+                ' Text does not yet include the key being typed, and the key replaces any selected
+                ' text. When MaxLength-1 characters (4 of 5) are left, an accepted keystroke fills
+                ' the box and focus moves on.
                 SendKeys.Send("{TAB}")
             End If
         Catch ex As Exception

@@ -84,6 +84,12 @@ Public Class FileModuleTests
             Assert.Equal("", CommHihoInfo.HihoInfo_Name)
             Assert.Equal("", CommHihoInfo.HihoInfo_HokenNum)
 
+            ' 読めない行で失敗しても表は残り、書き戻しで記録は失われない
+            File.AppendAllText(CommHihoInfo.FilePath, "81330011,1234567" & vbCrLf, SJis)
+            Assert.Throws(Of IndexOutOfRangeException)(Sub() CommHihoInfo.SetTable_HihoInfo())
+            CommHihoInfo.Write_HihoInfoFile()
+            Assert.Equal(2, File.ReadAllLines(CommHihoInfo.FilePath).Length)
+
             File.AppendAllText(CommHihoInfo.FilePath, HihoLine & vbCrLf, SJis)
             Assert.ThrowsAny(Of Exception)(Sub() CommHihoInfo.SetTable_HihoInfo())
         Finally
@@ -93,7 +99,7 @@ Public Class FileModuleTests
     End Sub
 
     <Fact>
-    Public Sub Claim_file_round_trips_and_a_short_line_throws()
+    Public Sub Claim_file_round_trips_and_a_short_line_throws_keeping_the_table()
         Dim keep As String = CommFESD001.FilePath
         Try
             CommFESD001.FilePath = Temp("fesd.csv")
@@ -107,13 +113,13 @@ Public Class FileModuleTests
             CommFESD001.FESD001_Name = "山田次郎"
             CommFESD001.RowAdd_FESD001()
             CommFESD001.Read_Row_FESD001(0)
-            CommFESD001.FESD001_Biko = "備考あり"
+            CommFESD001.FESD001_Biko = "備考,""あり""" & vbCrLf & "二行目"
             CommFESD001.Modify_Row_FESD001(0)
             CommFESD001.Write_FESD001File()
             CommFESD001.SetTable_FESD001()
             Assert.Equal(2, CommFESD001.Tbl_MaxRow)
             CommFESD001.Read_Row_FESD001(0)
-            Assert.Equal("備考あり", CommFESD001.FESD001_Biko)
+            Assert.Equal("備考,""あり""" & vbCrLf & "二行目", CommFESD001.FESD001_Biko)
             Assert.Equal("山田太郎", CommFESD001.FESD001_Name)
             CommFESD001.Read_Row_FESD001(1)
             Assert.Equal("山田次郎", CommFESD001.FESD001_Name)
@@ -121,6 +127,7 @@ Public Class FileModuleTests
 
             File.AppendAllText(CommFESD001.FilePath, "33,1,2345678" & vbCrLf, SJis)
             Assert.Throws(Of IndexOutOfRangeException)(Sub() CommFESD001.SetTable_FESD001())
+            Assert.Equal(2, CommFESD001.Get_RowCnt())
         Finally
             CommFESD001.FilePath = keep
         End Try

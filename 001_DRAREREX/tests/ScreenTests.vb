@@ -172,6 +172,11 @@ Public Class ChangeTests
             Assert.Contains("81330011,1234567,山田一郎,1,3450612,記号1,12,06130017,7,2,1,", lines)
             Assert.Contains("81330029,7654321,佐藤花子,1,3450612,記号1,12,06130017,7,2,1,", lines)
             Assert.True(f.Panel1.Enabled)
+
+            ' 請求書のないファイルでも処理は終わる
+            WriteClaims()
+            f.HihoMst_Matching(ClaimFile)
+            Assert.Equal(2, CommHihoInfo.Tbl_HihoInfo.Rows.Count)
         Finally
             f.Close()
             File.WriteAllText(master, HihoLine & vbCrLf, SJis)
