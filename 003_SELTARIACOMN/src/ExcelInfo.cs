@@ -86,21 +86,32 @@ namespace SELTARIA.COMN
             ObjBooks = ObjApp.Workbooks;
 
             //エクセルのファイルを読み込む
-            ObjBook = ObjBooks.Open(inputPath
-                                   , Type.Missing//UpdateLinks
-                                   , Type.Missing//ReadOnly
-                                   , Type.Missing//Format
-                                   , Type.Missing//Password
-                                   , Type.Missing//WriteResPassword
-                                   , Type.Missing//IgnoreReadOnlyRecommended
-                                   , Type.Missing//Origin
-                                   , Type.Missing//Delimiter
-                                   , Type.Missing//Editable
-                                   , Type.Missing//Notify
-                                   , Type.Missing//Converter
-                                   , Type.Missing//AddToMru
-                                   , Type.Missing//Local
-                                   , Type.Missing);//CorruptLoad
+            try
+            {
+                ObjBook = ObjBooks.Open(inputPath
+                                       , Type.Missing//UpdateLinks
+                                       , Type.Missing//ReadOnly
+                                       , Type.Missing//Format
+                                       , Type.Missing//Password
+                                       , Type.Missing//WriteResPassword
+                                       , Type.Missing//IgnoreReadOnlyRecommended
+                                       , Type.Missing//Origin
+                                       , Type.Missing//Delimiter
+                                       , Type.Missing//Editable
+                                       , Type.Missing//Notify
+                                       , Type.Missing//Converter
+                                       , Type.Missing//AddToMru
+                                       , Type.Missing//Local
+                                       , Type.Missing);//CorruptLoad
+            }
+            catch
+            {
+                // A file that cannot be opened leaves no application running behind the throw.
+                ObjApp.Quit();
+                ReleaseComObject(ObjBooks);
+                ReleaseComObject(ObjApp);
+                throw;
+            }
 
             //開いたExcelのファイルのSheetsを作る
             ObjSheets = ObjBook.Worksheets as Excel.Sheets;
@@ -276,12 +287,11 @@ namespace SELTARIA.COMN
         public ResultExcelInfoPerson SetCellHorizontalAlignment(string cellName, HorizontalAlign type)
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
-            SelectExcelCell(cellName);
+            // An invalid cell name leaves no cell selected, so nothing is aligned and IsResult
+            // stays false.
+            resultCls.IsResult = SelectExcelCell(cellName).IsResult;
             SetCellHorizontalAlign(type);
-            // SelectExcelCell swallows its own failure, so IsResult is true here even when the
-            // cell name was invalid and nothing was aligned.
             this.ReleaseExcelRange();
-            resultCls.IsResult = true;
             return resultCls;
         }
 
@@ -334,10 +344,9 @@ namespace SELTARIA.COMN
         public ResultExcelInfoPerson SetCellVerticalAlignment(string cellName, VerticalAlignment type)
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
-            SelectExcelCell(cellName);
+            resultCls.IsResult = SelectExcelCell(cellName).IsResult;
             this.SetCellVerticalAlignment(type);
             this.ReleaseExcelRange();
-            resultCls.IsResult = true;
             return resultCls;
         }
 
@@ -438,8 +447,8 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // On failure the catch leaves Range unchanged, so a following color or alignment
-                // call acts on whatever Range held before.
+                // On failure the catch clears Range, so a following color or alignment call acts
+                // on no cell rather than on whatever Range held before.
                 this.Range = (Excel.Range)this.ObjSheet.Range[cellName]; //セル名で選択する
                 ObjSheet.Select(System.Reflection.Missing.Value);
                 this.Range.Select();
@@ -447,6 +456,7 @@ namespace SELTARIA.COMN
             }
             catch (Exception e)
             {
+                this.Range = null;
                 resultCls.ResultContent = e.Message;
             }
             return resultCls;
@@ -499,10 +509,9 @@ namespace SELTARIA.COMN
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             SelectExcelCell(cells);
-            SetCellColor(color);
+            // SetCellColor reports false when the selection failed and no cell is selected.
+            resultCls.IsResult = SetCellColor(color).IsResult;
             this.ReleaseExcelRange();
-            // IsResult is forced true even when the selection or coloring failed.
-            resultCls.IsResult = true;
             return resultCls;
         }
 
@@ -746,11 +755,13 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                // ObjSheet is reassigned to the deleted sheet, so calls that work on the current
-                // sheet afterwards act on a deleted object until SheetNew or GetSheetName selects
-                // another one.
-                this.ObjSheet = (Excel.Worksheet)ObjBook.Sheets[no];
-                this.ObjSheet.Delete();
+                // The current sheet stays current; when it is the one deleted, the first sheet
+                // left becomes current, so later calls never act on a deleted sheet.
+                Excel.Worksheet ws = (Excel.Worksheet)ObjBook.Sheets[no];
+                bool isCurrent = ws.Name == this.ObjSheet.Name;
+                ws.Delete();
+                ReleaseComObject(ws);
+                if (isCurrent) { this.ObjSheet = (Excel.Worksheet)ObjBook.Sheets[1]; }
                 resultCls.IsResult = true;
             }
             catch (Exception e)
@@ -1121,6 +1132,7 @@ namespace SELTARIA.COMN
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             //終了時にはオブジェクトごと解放しないとファイルが閉じない等の不具合が発生することがある。
+            this.ReleaseExcelRange();
             ReleaseComObject(ObjSheet);
             ReleaseComObject(ObjSheets);
             ReleaseComObject(ObjBook);
@@ -1142,6 +1154,7 @@ namespace SELTARIA.COMN
         {
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             //終了時にはオブジェクトごと解放しないとファイルが閉じない等の不具合が発生することがある。
+            this.ReleaseExcelRange();
             ReleaseComObject(ObjSheet);
             ReleaseComObject(ObjSheets);
 

@@ -163,6 +163,8 @@ namespace SELTARIA.COMN.Tests
             Assert.Equal(3, xls.GetSheetIndex("写し").Count);
             Assert.False(xls.GetSheetIndex("無い").IsResult);
             Assert.True(xls.DeleteSheet(1).IsResult);
+            // 開いていたシートを消すと、先頭のシートに移る
+            Assert.True(xls.SetData("after", 1, 2).IsResult);
             Assert.True(xls.SheetNew("写し").IsResult);
             Assert.Equal("base", xls.GetCellData(1, 1).Value);
             Assert.True(xls.SheetNameChange("改名").IsResult);
@@ -178,6 +180,7 @@ namespace SELTARIA.COMN.Tests
             Assert.Equal(2, wb.NumberOfSheets);
             XSSFSheet sheet = (XSSFSheet)wb.GetSheet("改名");
             Assert.Equal("Sheet1", wb.GetSheetName(0));
+            Assert.Equal("after", wb.GetSheetAt(0).GetRow(0).GetCell(1).StringCellValue);
             Assert.Equal(new byte[] { 0, 128, 0 }, sheet.TabColor.RGB);
             Assert.Equal(new[] { 3 }, sheet.RowBreaks);
             Assert.Single(wb.GetAllPictures());
