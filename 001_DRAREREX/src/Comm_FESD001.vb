@@ -13,7 +13,7 @@ Module Comm_FESD001
         Public Shared Tbl_PosRow As Integer
         Private Shared _FESD001_Todofuken As String
         Private Shared _FESD001_Tensu As String
-        Private Shared _FESD001_Iryokinan As String
+        Private Shared _FESD001_Iryokikan As String
         Private Shared _FESD001_ShinYYMM As String
         Private Shared _FESD001_IpanKbn As String
         Private Shared _FESD001_Nyugai As String
@@ -60,12 +60,12 @@ Module Comm_FESD001
             End Set
         End Property
 
-        Public Shared Property FESD001_Iryokinan() As String
+        Public Shared Property FESD001_Iryokikan() As String
             Get
-                Return _FESD001_Iryokinan
+                Return _FESD001_Iryokikan
             End Get
             Set(ByVal Value As String)
-                _FESD001_Iryokinan = Value
+                _FESD001_Iryokikan = Value
             End Set
         End Property
 
@@ -343,7 +343,7 @@ Module Comm_FESD001
 
                 newRow("都道府県") = FESD001_Todofuken
                 newRow("点数表") = FESD001_Tensu
-                newRow("医療機関番号") = FESD001_Iryokinan
+                newRow("医療機関番号") = FESD001_Iryokikan
                 newRow("診療年月") = FESD001_ShinYYMM
                 newRow("一般後期区分") = FESD001_IpanKbn
                 newRow("本人家族入外区分") = FESD001_Nyugai
@@ -385,7 +385,7 @@ Module Comm_FESD001
             Try
                 FESD001_Todofuken = Tbl_FESD001.Rows(nRow).Item("都道府県").ToString
                 FESD001_Tensu = Tbl_FESD001.Rows(nRow).Item("点数表").ToString
-                FESD001_Iryokinan = Tbl_FESD001.Rows(nRow).Item("医療機関番号").ToString
+                FESD001_Iryokikan = Tbl_FESD001.Rows(nRow).Item("医療機関番号").ToString
                 FESD001_ShinYYMM = Tbl_FESD001.Rows(nRow).Item("診療年月").ToString
                 FESD001_IpanKbn = Tbl_FESD001.Rows(nRow).Item("一般後期区分").ToString
                 FESD001_Nyugai = Tbl_FESD001.Rows(nRow).Item("本人家族入外区分").ToString
@@ -421,7 +421,7 @@ Module Comm_FESD001
             Try
                 Tbl_FESD001.Rows(nRow).Item("都道府県") = FESD001_Todofuken
                 Tbl_FESD001.Rows(nRow).Item("点数表") = FESD001_Tensu
-                Tbl_FESD001.Rows(nRow).Item("医療機関番号") = FESD001_Iryokinan
+                Tbl_FESD001.Rows(nRow).Item("医療機関番号") = FESD001_Iryokikan
                 Tbl_FESD001.Rows(nRow).Item("診療年月") = FESD001_ShinYYMM
                 Tbl_FESD001.Rows(nRow).Item("一般後期区分") = FESD001_IpanKbn
                 Tbl_FESD001.Rows(nRow).Item("本人家族入外区分") = FESD001_Nyugai

@@ -210,7 +210,7 @@ Module Comm_TFRE
         ''' 22, 24) pass and every other key is swallowed. Attaching it to another control type
         ''' throws InvalidCastException.
         ''' </summary>
-        Public Shared Sub Mumeric_InputChk(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+        Public Shared Sub Numeric_InputChk(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
 
             '数値のみの入力制御
             Dim objText As System.Windows.Forms.TextBox = DirectCast(sender, System.Windows.Forms.TextBox)
@@ -226,7 +226,7 @@ Module Comm_TFRE
         ''' <summary>
         ''' Same filter for a ComboBox, and the sender must be a ComboBox.
         ''' </summary>
-        Public Shared Sub Mumeric_InputChk_cmb(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) 'ADD 2019/08/25
+        Public Shared Sub Numeric_InputChk_cmb(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) 'ADD 2019/08/25
 
             '数値のみの入力制御
             Dim objText As System.Windows.Forms.ComboBox = DirectCast(sender, System.Windows.Forms.ComboBox)

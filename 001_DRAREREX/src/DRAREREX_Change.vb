@@ -63,7 +63,7 @@ Public Class DRAREREX_Change
     End Sub
 
     ' Enterkey押下時の動き
-    Private Sub DRAREREX_OutPut_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub DRAREREX_Change_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         Dim direction As Boolean
 
@@ -78,7 +78,7 @@ Public Class DRAREREX_Change
     End Sub
 
     'エンタは効かない
-    Private Sub DRAREREXOutPut_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub DRAREREX_Change_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         ' KeyPreview sends KeyPress here first, so the Return character is swallowed after KeyDown
         ' has already moved focus.
         If (e.KeyChar = Chr(Keys.Return)) Then
@@ -91,17 +91,17 @@ Public Class DRAREREX_Change
 
         Dim SelTextBox As TextBox = DirectCast(sender, TextBox)
         Dim Selbox As String
-        Dim Debuk As String
+        Dim SelName As String
 
         Try
 
             Selbox = SelTextBox.Text
-            Debuk = SelTextBox.Name
+            SelName = SelTextBox.Name
 
-            Select Case Debuk
+            Select Case SelName
                 Case "TextBox1"
                     ' Controls are chosen by Name, so renaming TextBox1 drops the numeric filter.
-                    CommTFRE.Mumeric_InputChk(sender, e)
+                    CommTFRE.Numeric_InputChk(sender, e)
             End Select
 
             'テキストボックスの文字列のバイト数と最大バイト数-1を比較する
@@ -232,7 +232,7 @@ Public Class DRAREREX_Change
             ' kept.
             Call HihoMst_BackUp()                                                         '被保険者マスタをバックアップする。
 
-            Call HihoMst_Matching(CommFESD001.FilePath)                                   ''被保険者マスタと後期資格バッチ処理。
+            Call HihoMst_Matching(CommFESD001.FilePath)                                   ''被保険者マスタと請求書ファイルのマッチング処理。
 
             ' The master is written only after every row has been merged; a failure in the loop
             ' skips the write.
@@ -241,7 +241,7 @@ Public Class DRAREREX_Change
             ''前月分のファイルを削除する設定になっているか？
             If Comm_Conf.CommConf.Conf_AutoDel = "1" Then
                 ' Old files are removed only after the new master is written.
-                Call Delete_HihoMst()
+                Call Delete_FESD001File()
             End If
 
             ''----------------------------------------------------------------------------
@@ -276,7 +276,7 @@ Public Class DRAREREX_Change
 
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
         Me.Close()
 
@@ -357,10 +357,10 @@ Public Class DRAREREX_Change
     End Sub
 
     ''' <summary>
-    ''' 被保険者マスタと後期資格ファイルのマッチング処理を行う
+    ''' 被保険者マスタと請求書ファイルのマッチング処理を行う
     ''' </summary>
-    ''' <param name="pFESD00_FilePath">後期資格ファイルのパス</param>
-    Public Sub HihoMst_Matching(pFESD00_FilePath As String)
+    ''' <param name="pFESD001_FilePath">請求書ファイルのパス</param>
+    Public Sub HihoMst_Matching(pFESD001_FilePath As String)
 
         Dim Cnt As Integer
 
@@ -370,7 +370,7 @@ Public Class DRAREREX_Change
 
             ' Resets the path from the argument so the method does not depend on the caller having
             ' set it.
-            CommFESD001.FilePath = pFESD00_FilePath
+            CommFESD001.FilePath = pFESD001_FilePath
             Call CommFESD001.SetTable_FESD001()
 
             ''プログレスバーの表示
@@ -434,7 +434,7 @@ Public Class DRAREREX_Change
     ''' <summary>
     ''' 過去の請求ファイル削除
     ''' </summary>
-    Public Sub Delete_HihoMst()
+    Public Sub Delete_FESD001File()
 
         Dim WK_BackMonth As String
         Dim Di_Files As System.IO.DirectoryInfo

@@ -46,7 +46,7 @@ Public Class DRAREREX_Entry
             ' 福祉医療費請求書情報　テーブルへの再表示処理
             Set_TextBoxToWkTbl()
 
-            ' 過去入力ゲームに共通情報に設定
+            ' 画面名を共通情報に設定
             CommTFRE.Sp_GamName = Me.Name
 
         Catch ex As Exception
@@ -61,14 +61,14 @@ Public Class DRAREREX_Entry
 
             Call TxtBox_Cls()
             Call Label_Cls()
-            Call Buton_Cls()
+            Call Button_Cls()
             Call Set_HintMsg()
 
             TextBox3.Focus()
 
             If CommTFRE.Sp_GamName = "DRAREREX_List" Then
                 ' 福祉医療費請求書情報　テーブルロード
-                Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)           ' 過去入力ゲームの情報を読込
+                Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)           ' 過去入力画面の情報を読込
 
                 Call Set_WkTblToTextBox()                                       ' FESD001からTextBoxにセット
                 sw_Gam = 1
@@ -300,7 +300,7 @@ Public Class DRAREREX_Entry
         End If
 
     End Sub
-    Sub Buton_Cls()
+    Sub Button_Cls()
         Dim butpic As System.IO.Stream
 
         ' The resource name is prefixed with the root namespace "DRAREREX". Renaming either the
@@ -409,7 +409,7 @@ Public Class DRAREREX_Entry
     ''' <summary>
     ''' Shows the code list beside the focused combo, sized to its number of lines.
     ''' </summary>
-    Private Sub CombBox_GotFocus(sender As Object, e As EventArgs) Handles ComboBox4.GotFocus, ComboBox3.GotFocus, ComboBox2.GotFocus, ComboBox1.GotFocus, ComboBox5.GotFocus
+    Private Sub ComboBox_GotFocus(sender As Object, e As EventArgs) Handles ComboBox4.GotFocus, ComboBox3.GotFocus, ComboBox2.GotFocus, ComboBox1.GotFocus, ComboBox5.GotFocus
         Dim SendObj As ComboBox = DirectCast(sender, ComboBox)
 
         Try
@@ -572,7 +572,7 @@ Public Class DRAREREX_Entry
                 Case "TextBox3", "TextBox4", "TextBox5", "TextBox11", "TextBox12", "TextBox13", "TextBox14", "TextBox16", "TextBox17", "TextBox18", "TextBox21", "TextBox22"
                     '   数値項目　チェック
                     '   入力チェック
-                    CommTFRE.Mumeric_InputChk(sender, e)
+                    CommTFRE.Numeric_InputChk(sender, e)
             End Select
             Dim s As String = SendObj.Text
             ' KeyPress runs before the character is inserted, and the key replaces any selected
@@ -601,7 +601,7 @@ Public Class DRAREREX_Entry
                 Case "ComboBox1", "ComboBox2", "ComboBox3", "ComboBox4", "ComboBox5"
                     '   数値項目　チェック
                     '   入力チェック
-                    Call CommTFRE.Mumeric_InputChk_cmb(sender, e)
+                    Call CommTFRE.Numeric_InputChk_cmb(sender, e)
             End Select
             Dim s As String = SendObj.Text
             ' Every combo has MaxLength 1, so Length - SelectionLength = 0 means the first accepted
@@ -627,7 +627,7 @@ Public Class DRAREREX_Entry
             ' 4-10. For "AABCCCCCCC" that gives "AA", "B" and "CCCCCCC".
             CommFESD001.FESD001_Todofuken = Mid(Trim(TextBox1.Text), 1, 2)
             CommFESD001.FESD001_Tensu = Mid(Trim(TextBox1.Text), 3, 1)
-            CommFESD001.FESD001_Iryokinan = Mid(Trim(TextBox1.Text), 4, 7)
+            CommFESD001.FESD001_Iryokikan = Mid(Trim(TextBox1.Text), 4, 7)
             CommFESD001.FESD001_ShinYYMM = Trim(TextBox3.Text)
             CommFESD001.FESD001_Fukufutan = Trim(TextBox4.Text)
             CommFESD001.FESD001_Fukujukyu = Trim(TextBox5.Text)
@@ -658,7 +658,7 @@ Public Class DRAREREX_Entry
         End Try
     End Sub
 
-    ' ワークテーブルのデータ-->テキストボックス（前へボタン、次へボタン、過去入力ゲームへのデータセット）
+    ' ワークテーブルのデータ-->テキストボックス（前へボタン、次へボタン、過去入力画面へのデータセット）
     Sub Set_WkTblToTextBox()
 
         Try
@@ -737,7 +737,7 @@ Public Class DRAREREX_Entry
                 ' A pointer equal to Tbl_MaxRow means the screen is the new entry past the last
                 ' stored row.
                 If CommFESD001.Tbl_MaxRow = CommFESD001.Tbl_PosRow Then
-                    ' 過去入力ゲームから遷移の時で変更あり
+                    ' 過去入力画面から遷移の時で変更あり
                     If sw_Gam = 0 Then
                         If Fixing_Chk() = False Then
                             sw_Mod = 1
@@ -765,7 +765,7 @@ Public Class DRAREREX_Entry
                     TextBox3.Focus()
                     sw_Gam = 0
                 Else
-                    ' 過去入力ゲームから遷移の時で変更あり
+                    ' 過去入力画面から遷移の時で変更あり
                     If Fixing_Chk() = False Then
                         sw_Mod = 1
                     End If
@@ -790,7 +790,7 @@ Public Class DRAREREX_Entry
                         CommFESD001.Tbl_PosRow = CommFESD001.Tbl_MaxRow                     ' 現在ポインター
                     Else
                         ' ワークテーブルのデータ-->テキストボックス
-                        Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)           ' 過去入力ゲームの情報を読込
+                        Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)           ' 過去入力画面の情報を読込
 
                         Call Set_WkTblToTextBox()                                       ' FESD001からTextBoxにセット
                         sw_Gam = 1
@@ -858,7 +858,7 @@ Public Class DRAREREX_Entry
             CommFESD001.Tbl_PosRow = CommFESD001.Tbl_PosRow - 1                             '現在ポインター
 
             ' ワークテーブルのデータ-->テキストボックス
-            Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)                       ' 過去入力ゲームの情報を読込
+            Call CommFESD001.Read_Row_FESD001(CommFESD001.Tbl_PosRow)                       ' 過去入力画面の情報を読込
 
             Call Set_WkTblToTextBox()                                                       ' FESD001からTextBoxにセット
 
@@ -1412,8 +1412,8 @@ Public Class DRAREREX_Entry
 
             Call Label_Cls()
 
-            ' 別ゲームに後からすぐ戻ってこれる様に遷移時にチェックしとく
-            If GameSeni_Chk() = False Then
+            ' 別画面に後からすぐ戻ってこれる様に遷移時にチェックしとく
+            If GamenSeni_Chk() = False Then
                 Exit Sub
 
             End If
@@ -1440,13 +1440,13 @@ Public Class DRAREREX_Entry
             End Select
             ' Display_Init rebuilds the screen after the dialog closes, either from the row at
             ' Tbl_PosRow or by rereading the file. Work-table changes not yet saved are lost,
-            ' which is why GameSeni_Chk asks first.
+            ' which is why GamenSeni_Chk asks first.
             Call Display_Init()
 
             ' 福祉医療費請求書情報　テーブルへの再表示処理
             Set_TextBoxToWkTbl()
 
-            ' 過去入力ゲームに共通情報に設定
+            ' 画面名を共通情報に設定
             CommTFRE.Sp_GamName = Me.Name
 
         Catch ex As Exception
@@ -1455,7 +1455,7 @@ Public Class DRAREREX_Entry
 
     End Sub
     ' 画面遷移時チェック
-    Function GameSeni_Chk() As Boolean
+    Function GamenSeni_Chk() As Boolean
         ' An edited screen must validate before leaving, and unsaved changes then need
         ' confirmation. Returns False when validation fails or the user answers No.
         Dim rtn As Boolean = False

@@ -48,7 +48,7 @@ Public Class DRAREREX_OutPut
 
         Try
             '## 数値入力チェック
-            Call Comm_TFRE.CommTFRE.Mumeric_InputChk(sender, e)
+            Call Comm_TFRE.CommTFRE.Numeric_InputChk(sender, e)
 
             '最大文字数に達したら自動的に次のコントロールへフォーカスを移す
             If (e.KeyChar <> ChrW(Keys.Back)) AndAlso Not e.Handled AndAlso (tBox.Text.Length - tBox.SelectionLength = tBox.MaxLength - 1) Then

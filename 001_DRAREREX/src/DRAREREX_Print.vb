@@ -24,12 +24,12 @@ Public Class DRAREREX_Print
     Const CON_COL_HOKENNUM As Integer = 58 '保険者番号
     Const CON_COL_NYUINYMD As Integer = 64 '入院年月日
     Const CON_COL_SINDAY As Integer = 72 '診療日数
-    Const CON_COL_WARIA As Integer = 76 '割合
+    Const CON_COL_WARIAI As Integer = 76 '割合
     Const CON_COL_SEIKYUTEN As Integer = 79 '請求点数
     Const CON_COL_SEIKYUGAKU As Integer = 85 '請求額
     Const CON_COL_ITIBU As Integer = 91 '一部
     Const CON_COL_HIHOKIGO As Integer = 97 '被保険者記号
-    Const CON_COL_HITONUM As Integer = 109 '被保険者記号/被保険者番号(枝番)
+    Const CON_COL_HIHONUM As Integer = 109 '被保険者記号/被保険者番号(枝番)
     Const CON_COL_FUTANNUM As Integer = 121 '公費負担者番号
     Const CON_COL_KOUHITEN As Integer = 128 '公費点数
 
@@ -76,14 +76,14 @@ Public Class DRAREREX_Print
         Dim tBox As TextBox = DirectCast(sender, TextBox)
 
     End Sub
-    Private Sub DRAREREX_OutPut_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub DRAREREX_Print_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         ' Ctrl+Enter is left alone, and Shift+Enter moves focus backwards.
         If e.KeyCode = Keys.Enter AndAlso Not e.Control Then
             'エンターキーならTabキー入力に変換
             Me.SelectNextControl(Me.ActiveControl, Not e.Shift, True, True, True)
         End If
     End Sub
-    Private Sub DRAREREX_OutPut_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
+    Private Sub DRAREREX_Print_KeyPress(sender As Object, e As KeyPressEventArgs) Handles MyBase.KeyPress
         If e.KeyChar = ChrW(Keys.Return) Then
             'EnterキーによるBeep音をキャンセル
             e.Handled = True
@@ -101,7 +101,7 @@ Public Class DRAREREX_Print
             Select Case str_Name
                 Case "TextBox1"
                     '## 数値入力チェック
-                    Call Comm_TFRE.CommTFRE.Mumeric_InputChk(sender, e)
+                    Call Comm_TFRE.CommTFRE.Numeric_InputChk(sender, e)
             End Select
 
             '最大文字数に達したら自動的に次のコントロールへフォーカスを移す
@@ -249,7 +249,7 @@ Public Class DRAREREX_Print
             ' 印刷テーブルを読み込む
             Call Comm_FESD001.CommFESD001.SetTable_FESD001()
 
-            'Boock Open
+            'Book Open
             Call xlsData.FileSave(str_chkfile, False)
 
             ' シートNo設定
@@ -327,7 +327,7 @@ Public Class DRAREREX_Print
                     Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Nisu, int_SetLine + int_GetCnt_Loop, CON_COL_SINDAY)
 
                     '割合
-                    Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Wariai, int_SetLine + int_GetCnt_Loop, CON_COL_WARIA)
+                    Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Wariai, int_SetLine + int_GetCnt_Loop, CON_COL_WARIAI)
 
                     '請求点数
                     Call xlsData.SetData(CType(Comm_FESD001.CommFESD001.FESD001_Fukutensu, Integer).ToString("#,0"), int_SetLine + int_GetCnt_Loop, CON_COL_SEIKYUTEN)
@@ -349,7 +349,7 @@ Public Class DRAREREX_Print
                     Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Hihokigo, int_SetLine + int_GetCnt_Loop, CON_COL_HIHOKIGO)
 
                     '被保険者記号/被保険者番号(枝番)
-                    Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Hihoban, int_SetLine + int_GetCnt_Loop, CON_COL_HITONUM)
+                    Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Hihoban, int_SetLine + int_GetCnt_Loop, CON_COL_HIHONUM)
 
                     '公費負担者番号
                     Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Kouhifutan, int_SetLine + int_GetCnt_Loop, CON_COL_FUTANNUM)

@@ -196,7 +196,7 @@ Public Class ChangeTests
         Dim f As New DRAREREX_Change
         f.Show()
         Try
-            f.Delete_HihoMst()
+            f.Delete_FESD001File()
         Finally
             f.Close()
         End Try
