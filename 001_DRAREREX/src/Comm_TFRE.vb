@@ -175,13 +175,7 @@ Module Comm_TFRE
         End Sub
         Public Shared Function Hash_ExistsChk(ByVal HashuName As System.Collections.Hashtable, ByVal Key As String) As Boolean
 
-            Dim chkHashu As Boolean = False
-
-            If HashuName.ContainsKey(Key) Then
-                chkHashu = True
-            End If
-
-            Return chkHashu
+            Return HashuName.ContainsKey(Key)
 
         End Function
 
@@ -191,12 +185,8 @@ Module Comm_TFRE
         ''' </summary>
         Public Shared Function Get_HashData(ByVal HashuName As System.Collections.Hashtable, ByVal Key As String) As String
 
-            Dim HashuData As String
-
             Try
-                HashuData = CStr(HashuName(Key))
-
-                Return HashuData
+                Return CStr(HashuName(Key))
 
             Catch ex As Exception
                 Throw
@@ -459,18 +449,14 @@ Module Comm_TFRE
         ''' </summary>
         Public Shared Function FormOpen_Chk(ByVal frmName As String) As Boolean
 
-            Dim frm_Open As Boolean = False
-
             For Each f As System.Windows.Forms.Form In My.Application.OpenForms
                 If frmName = f.Name Then
-                    Return frm_Open
+                    Return False
                 End If
             Next
 
             'フォームが開かれていない場合のみTrueにする
-            If Not frm_Open Then frm_Open = True
-
-            Return frm_Open
+            Return True
 
         End Function
 

@@ -57,9 +57,6 @@ Public Class DRAREREX_Change
     ' Textboxのマウスクリック時に発生するイベント
     Private Sub TextBox_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox1.MouseClick
 
-        Dim SelTextBox As TextBox = DirectCast(sender, TextBox)                      ''フォーカス取得テキストボックス
-
-
     End Sub
 
     ' Enterkey押下時の動き
@@ -213,7 +210,7 @@ Public Class DRAREREX_Change
             ''----------------------------------------------------------------------------
             ''確認メッセージ
             ''----------------------------------------------------------------------------
-            If MsgBox(String.Format(CStr(CommTFRE.Hash_MsgMst("M0001".ToString)), "月次処理を実行します。"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "月次処理実行確認") = MsgBoxResult.No Then
+            If MsgBox(String.Format(CStr(CommTFRE.Hash_MsgMst("M0001")), "月次処理を実行します。"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "月次処理実行確認") = MsgBoxResult.No Then
                 ' No is the default button, so pressing Enter on the dialog lands here and nothing
                 ' is changed.
                 Exit Sub
@@ -449,7 +446,7 @@ Public Class DRAREREX_Change
             WK_Date = Date.Now
             ' The cutoff is Conf_Kikan months before the system clock's current month, not before
             ' the billing month; with 3, files older than three months back are removed.
-            WK_Date = WK_Date.AddMonths((CInt(CommConf.Conf_Kikan) * -1))
+            WK_Date = WK_Date.AddMonths(CInt(CommConf.Conf_Kikan) * -1)
             WK_BackMonth = WK_Date.ToString("yyyyMM")
 
             ' AllDirectories means matching files in subfolders of data are deleted as well.

@@ -403,8 +403,6 @@ Public Class DRAREREX_Entry
     End Sub
     Private Sub TextBox_MouseClick(sender As Object, e As MouseEventArgs) Handles TextBox4.MouseClick, TextBox3.MouseClick, TextBox9.MouseClick, TextBox5.MouseClick, TextBox1.MouseClick, TextBox16.MouseClick, TextBox17.MouseClick, TextBox14.MouseClick, TextBox13.MouseClick, TextBox12.MouseClick, TextBox11.MouseClick, TextBox23.MouseClick, TextBox22.MouseClick, TextBox21.MouseClick, TextBox20.MouseClick, TextBox19.MouseClick, TextBox18.MouseClick, TextBox2.MouseClick
 
-        Dim SendObj As TextBox = DirectCast(sender, TextBox)
-
     End Sub
     ''' <summary>
     ''' Shows the code list beside the focused combo, sized to its number of lines.
@@ -467,7 +465,6 @@ Public Class DRAREREX_Entry
     ''' </summary>
     Private Sub TextBox_LostFocus(sender As Object, e As EventArgs) Handles TextBox4.LostFocus, TextBox5.LostFocus
 
-        Dim SendObj As TextBox = DirectCast(sender, TextBox)
         Try
             If Trim(TextBox4.Text) = "" Or Trim(TextBox5.Text) = "" Then
             Else
@@ -905,7 +902,7 @@ Public Class DRAREREX_Entry
             End If
 
             ' 保存処理
-            If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001".ToString), "入力された福祉医療費請求書の登録を行います。" & vbCrLf), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "福祉医療費請求書の登録確認") = MsgBoxResult.No Then
+            If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001"), "入力された福祉医療費請求書の登録を行います。" & vbCrLf), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "福祉医療費請求書の登録確認") = MsgBoxResult.No Then
                 Exit Sub
             End If
 
@@ -1001,7 +998,6 @@ Public Class DRAREREX_Entry
     ''' the end returns True.
     ''' </summary>
     Function Input_Chk() As Boolean
-        Dim rtn As Boolean = False
         Try
             Call Label_Cls()
 
@@ -1374,7 +1370,7 @@ Public Class DRAREREX_Entry
             Call Label_Cls()
             ' No is the default answer, so a stray Enter keeps the form open.
             If Mitouroku_Chk() = False Then
-                If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001".ToString), "保存されていないデータがあります。変更/登録内容が破棄されますが" & vbCrLf & "画面を閉じても"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "未登録確認") = MsgBoxResult.No Then
+                If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001"), "保存されていないデータがあります。変更/登録内容が破棄されますが" & vbCrLf & "画面を閉じても"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "未登録確認") = MsgBoxResult.No Then
                     Exit Sub
                 End If
             End If
@@ -1390,7 +1386,6 @@ Public Class DRAREREX_Entry
     Function Mitouroku_Chk() As Boolean
         ' True only when the screen matches its baseline and sw_Mod is 0. Every other path falls
         ' through and returns False.
-        Dim rtn As Boolean = False
         Try
 
             ' 項目全て同じ場合は登録済みとみなす
@@ -1458,7 +1453,6 @@ Public Class DRAREREX_Entry
     Function GamenSeni_Chk() As Boolean
         ' An edited screen must validate before leaving, and unsaved changes then need
         ' confirmation. Returns False when validation fails or the user answers No.
-        Dim rtn As Boolean = False
         Try
 
             If Fixing_Chk() = False Then
@@ -1470,7 +1464,7 @@ Public Class DRAREREX_Entry
             ' 未登録チェック
             If Mitouroku_Chk() = False Then
 
-                If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001".ToString), "保存されていないデータがあります。変更/登録内容が破棄されますが" & vbCrLf & "画面遷移して"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "未登録確認") = MsgBoxResult.No Then
+                If MsgBox(String.Format(CommTFRE.Hash_MsgMst("M0001"), "保存されていないデータがあります。変更/登録内容が破棄されますが" & vbCrLf & "画面遷移して"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "未登録確認") = MsgBoxResult.No Then
                     Exit Function
 
                 End If

@@ -73,7 +73,6 @@ Public Class DRAREREX_Print
     End Sub
 
     Private Sub TextBox_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseClick
-        Dim tBox As TextBox = DirectCast(sender, TextBox)
 
     End Sub
     Private Sub DRAREREX_Print_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
@@ -158,7 +157,7 @@ Public Class DRAREREX_Print
             Call Label_Cls()
 
             'パス生成
-            Comm_FESD001.CommFESD001.FilePath = Path.GetDirectoryName((System.Reflection.Assembly.GetExecutingAssembly().Location)) & "\data\" & Comm_TFRE.CommTFRE.Get_FileName(TextBox1.Text, Comm_Conf.CommConf.Conf_IryoNum)
+            Comm_FESD001.CommFESD001.FilePath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\data\" & Comm_TFRE.CommTFRE.Get_FileName(TextBox1.Text, Comm_Conf.CommConf.Conf_IryoNum)
 
             ' FilePath must be built before this check, because the check tests that exact file
             ' for existence.
@@ -167,7 +166,7 @@ Public Class DRAREREX_Print
             End If
 
             '印刷確認
-            If MsgBox(String.Format(CStr(Comm_TFRE.CommTFRE.Hash_MsgMst("M0001".ToString)), "印刷処理を実行します。"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "リスト印刷の確認") = MsgBoxResult.No Then
+            If MsgBox(String.Format(CStr(Comm_TFRE.CommTFRE.Hash_MsgMst("M0001")), "印刷処理を実行します。"), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "リスト印刷の確認") = MsgBoxResult.No Then
                 ' DefaultButton2 makes No the default, so pressing Enter at the prompt does not
                 ' print.
                 Exit Sub
@@ -225,9 +224,8 @@ Public Class DRAREREX_Print
     Public Function List_Out() As Boolean
         '処理概要：リスト出力
         '**************************************************
-        Dim xlsData As New ExcelInfo(Path.GetDirectoryName((System.Reflection.Assembly.GetExecutingAssembly().Location)) & "\tmp\" & CON_TMPFILE, CON_SHEETNM)
-        Dim SearchExcel As New ResultExcelInfoPerson  ' 検索結果パックデータ
-        Dim str_chkfile As String = Path.GetDirectoryName((System.Reflection.Assembly.GetExecutingAssembly().Location)) & "\xlsx\" & CON_OUTFILE '出力ファイル格納
+        Dim xlsData As New ExcelInfo(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\tmp\" & CON_TMPFILE, CON_SHEETNM)
+        Dim str_chkfile As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\xlsx\" & CON_OUTFILE '出力ファイル格納
         ' Record rows are this base plus the loop counter, so the first record is on row 6.
         Dim int_SetLine As Integer = 5 'エクセル開始位置
         Dim int_GetCnt_Loop As Integer = 1 'エクセル出力カウント
@@ -365,7 +363,7 @@ Public Class DRAREREX_Print
                     '備考
                     If Not Comm_FESD001.CommFESD001.FESD001_Biko = "" Then
                         ' Remarks go on the second row of the record's pair, in column 8.
-                        Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Biko.ToString(), int_SetLine + int_GetCnt_Loop + 1, 8)
+                        Call xlsData.SetData(Comm_FESD001.CommFESD001.FESD001_Biko, int_SetLine + int_GetCnt_Loop + 1, 8)
                     Else
                         Call xlsData.SetData(String.Empty, int_SetLine + int_GetCnt_Loop + 1, 8)
                     End If
