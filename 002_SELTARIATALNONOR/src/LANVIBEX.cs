@@ -344,10 +344,9 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                // "01" is added to reuse the 7-character day converter. The variable holds
-                // YYYYMMDD, not YYYYMM.
-                string YYYYMM = FromGYYMMDDToYYYYMMDD(Value + "01");
-                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMM)));
+                // "01" is added to reuse the 7-character day converter.
+                string YYYYMMDD = FromGYYMMDDToYYYYMMDD(Value + "01");
+                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMMDD)));
                 return d_DateTime.ToString("yyyy年MM月");
             }
             catch
@@ -405,8 +404,8 @@ namespace SELTARIA.TALNONOR
             try
             {
                 // The day is padded to 01 and then dropped by the "yyyyMM" format.
-                string YYYYMM = FromGYYMMDDToYYYYMMDD(Value + "01");
-                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMM)));
+                string YYYYMMDD = FromGYYMMDDToYYYYMMDD(Value + "01");
+                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMMDD)));
                 return d_DateTime.ToString("yyyyMM");
             }
             catch
@@ -467,8 +466,8 @@ namespace SELTARIA.TALNONOR
             try
             {
                 // Same padding, output as "yyyy/MM".
-                string YYYYMM = FromGYYMMDDToYYYYMMDD(Value + "01");
-                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMM)));
+                string YYYYMMDD = FromGYYMMDDToYYYYMMDD(Value + "01");
+                DateTime d_DateTime = DateTime.Parse(string.Format("{0:0000/00/00}", long.Parse(YYYYMMDD)));
                 return d_DateTime.ToString("yyyy/MM");
             }
             catch
@@ -551,8 +550,7 @@ namespace SELTARIA.TALNONOR
 
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("gyy年MM月", culture);
+                return DateTime.Now.ToString("gyy年MM月", culture);
             }
             catch
             {
@@ -572,8 +570,7 @@ namespace SELTARIA.TALNONOR
 
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("gyy年MM月dd日", culture);
+                return DateTime.Now.ToString("gyy年MM月dd日", culture);
             }
             catch
             {
@@ -585,8 +582,7 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("yyyy/MM");
+                return DateTime.Now.ToString("yyyy/MM");
             }
             catch
             {
@@ -597,8 +593,7 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("yyyy/MM/dd");
+                return DateTime.Now.ToString("yyyy/MM/dd");
             }
             catch
             {
@@ -618,8 +613,7 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("yyyy年MM月");
+                return DateTime.Now.ToString("yyyy年MM月");
             }
             catch
             {
@@ -636,8 +630,7 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("yyyy年MM月dd日");
+                return DateTime.Now.ToString("yyyy年MM月dd日");
             }
             catch
             {
@@ -655,10 +648,9 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
                 // Goes through the slash-separated converter, so the result is a 5-character
                 // GYYMM.
-                return FromSeirekiNengetuToGYYMM(d_DateTime.ToString("yyyy/MM"));
+                return FromSeirekiNengetuToGYYMM(DateTime.Now.ToString("yyyy/MM"));
             }
             catch
             {
@@ -675,9 +667,8 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
                 // Result is a 7-character GYYMMDD for today.
-                return FromSeirekiNengappiToGYYMMDD(d_DateTime.ToString("yyyy/MM/dd"));
+                return FromSeirekiNengappiToGYYMMDD(DateTime.Now.ToString("yyyy/MM/dd"));
             }
             catch
             {
@@ -694,9 +685,8 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
                 // Slashes are removed to give plain YYYYMM.
-                return d_DateTime.ToString("yyyy/MM").Replace("/", "");
+                return DateTime.Now.ToString("yyyy/MM").Replace("/", "");
             }
             catch
             {
@@ -713,8 +703,7 @@ namespace SELTARIA.TALNONOR
         {
             try
             {
-                DateTime d_DateTime = DateTime.Now;
-                return d_DateTime.ToString("yyyy/MM/dd").Replace("/", "");
+                return DateTime.Now.ToString("yyyy/MM/dd").Replace("/", "");
             }
             catch
             {

@@ -114,7 +114,7 @@ namespace SELTARIA.COMN
             }
 
             //開いたExcelのファイルのSheetsを作る
-            ObjSheets = ObjBook.Worksheets as Excel.Sheets;
+            ObjSheets = ObjBook.Worksheets;
 
             // GetSheetIndex returns Count 0 when no sheet has this name, so a missing name falls
             // back to the first sheet instead of indexing sheet 0, which the one-based Sheets
@@ -143,7 +143,7 @@ namespace SELTARIA.COMN
             ObjBook = ObjBooks.Add(Type.Missing); //新規作成
 
             //開いたExcelのファイルのSheetsを作る
-            ObjSheets = ObjBook.Worksheets as Excel.Sheets;
+            ObjSheets = ObjBook.Worksheets;
 
             // A new workbook holds only its default sheets, so an unknown name yields Count 0 and
             // the first sheet is taken.
@@ -388,7 +388,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                this.Range = (Excel.Range)this.ObjSheet.Range[startCell, endCell];
+                this.Range = this.ObjSheet.Range[startCell, endCell];
                 this.Range.Cells.Merge(Type.Missing);
                 switch (position)
                 {
@@ -449,7 +449,7 @@ namespace SELTARIA.COMN
             {
                 // On failure the catch clears Range, so a following color or alignment call acts
                 // on no cell rather than on whatever Range held before.
-                this.Range = (Excel.Range)this.ObjSheet.Range[cellName]; //セル名で選択する
+                this.Range = this.ObjSheet.Range[cellName]; //セル名で選択する
                 ObjSheet.Select(System.Reflection.Missing.Value);
                 this.Range.Select();
                 resultCls.IsResult = true;
@@ -549,7 +549,7 @@ namespace SELTARIA.COMN
             {
                 // Any cell of the row carries its height, so column 1 is used. Height is in
                 // points.
-                this.Range = (Excel.Range)this.ObjSheet.Cells[row, 1] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[row, 1];
                 this.Range.RowHeight = height;
                 resultCls.IsResult = true;
             }
@@ -569,7 +569,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                this.Range = (Excel.Range)this.ObjSheet.Cells[row, 1] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[row, 1];
                 this.Range.EntireRow.AutoFit();
                 resultCls.IsResult = true;
             }
@@ -658,7 +658,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                this.Range = (Excel.Range)this.ObjSheet.Cells[1, column] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[1, column];
                 // Width is in character units of the standard font, not points or pixels.
                 this.Range.Columns.ColumnWidth = width;
                 resultCls.IsResult = true;
@@ -679,7 +679,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                this.Range = (Excel.Range)this.ObjSheet.Cells[1, col] as Excel.Range;
+                this.Range = (Excel.Range)this.ObjSheet.Cells[1, col];
                 this.Range.EntireColumn.AutoFit();
                 resultCls.IsResult = true;
             }
@@ -730,7 +730,7 @@ namespace SELTARIA.COMN
             {
                 Excel.Worksheet ws = (Excel.Worksheet)ObjBook.Sheets[no];
                 //指定のシートの後の新しいシートとして配置される
-                ((Excel._Worksheet)ws).Copy(System.Reflection.Missing.Value, ws);
+                ws.Copy(System.Reflection.Missing.Value, ws);
                 // Copy with an After argument places the copy directly behind sheet "no", so it is
                 // always found at no + 1. Example: copying sheet 2 gives the new sheet index 3.
                 Excel.Worksheet ws2 = (Excel.Worksheet)ObjBook.Sheets[no + 1];
@@ -892,7 +892,7 @@ namespace SELTARIA.COMN
             ResultExcelInfoPerson resultCls = new ResultExcelInfoPerson();
             try
             {
-                this.ObjSheets = ObjBook.Worksheets as Excel.Sheets;
+                this.ObjSheets = ObjBook.Worksheets;
                 //再代入
                 this.ObjSheet = (Excel._Worksheet)ObjSheets[this.GetSheetIndex(sheetName, ObjSheets).Count];
                 resultCls.IsResult = true;
@@ -936,7 +936,7 @@ namespace SELTARIA.COMN
                 double left = (double)this.Range.Left;
                 double top = (double)this.Range.Top;
                 // The returned Shape is released at once because only its placement is needed.
-                ReleaseComObject((object)this.ObjSheet.Shapes.AddPicture(filePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, (float)left, (float)top, (float)width, (float)height));
+                ReleaseComObject(this.ObjSheet.Shapes.AddPicture(filePath, Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoTrue, (float)left, (float)top, (float)width, (float)height));
                 resultCls.IsResult = true;
             }
             catch (Exception e)
