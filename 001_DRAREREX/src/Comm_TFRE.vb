@@ -106,7 +106,7 @@ Module Comm_TFRE
         ''' and {1}. Msg2 is used only when Msg1 is non-empty, and a message holding {1} throws
         ''' FormatException unless both are given.
         ''' </summary>
-        Public Shared Sub MsgDipyOut(ByVal obj As ToolStripStatusLabel, ByVal MsgCode As String, Optional ByVal Msg1 As String = "", Optional ByVal Msg2 As String = "")
+        Public Shared Sub MsgDispOut(ByVal obj As ToolStripStatusLabel, ByVal MsgCode As String, Optional ByVal Msg1 As String = "", Optional ByVal Msg2 As String = "")
 
             Dim Msg As String = ""
             Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
@@ -140,10 +140,10 @@ Module Comm_TFRE
         End Sub
 
         ''' <summary>
-        ''' Same rules as MsgDipyOut, but shown in red with the error icon. The heading label is
+        ''' Same rules as MsgDispOut, but shown in red with the error icon. The heading label is
         ''' also turned red and is not reset here.
         ''' </summary>
-        Public Shared Sub ErrMsgDipyOut(ByVal obj As ToolStripStatusLabel, ByVal MidashiLabel As Label, ByVal MsgCode As String, Optional ByVal Msg1 As String = "", Optional ByVal Msg2 As String = "")
+        Public Shared Sub ErrMsgDispOut(ByVal obj As ToolStripStatusLabel, ByVal MidashiLabel As Label, ByVal MsgCode As String, Optional ByVal Msg1 As String = "", Optional ByVal Msg2 As String = "")
 
             Dim Msg As String = ""
             Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()

@@ -50,7 +50,7 @@ Public Class DRAREREX_Change
         SelTextBox.SelectAll()                                                       ''フォーカス時テキスト選択
 
         ''ガイダンス表示
-        CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0005", CStr(SelTextBox.Tag), "")
+        CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0005", CStr(SelTextBox.Tag), "")
 
     End Sub
 
@@ -134,10 +134,10 @@ Public Class DRAREREX_Change
 
                 Case "Button1"
                     '改行
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0017", "", "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0017", "", "")
                 Case "Button2"
                     ''ガイダンス表示
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
             End Select
 
         Catch ex As Exception
@@ -203,7 +203,7 @@ Public Class DRAREREX_Change
             If File.Exists(CommFESD001.FilePath) = False Then
                 Call TextBox1.Focus()
                 ''「ご指定の請求年月のファイルがないため、処理を実行できません。」
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0015", TextBox1.Text, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0015", TextBox1.Text, "")
                 Exit Sub
             End If
 
@@ -220,7 +220,7 @@ Public Class DRAREREX_Change
             ''月次実行中
             ''----------------------------------------------------------------------------
             ''ガイダンス表示
-            CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0019", "", "")
+            CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0019", "", "")
 
             ''メッセージをウインドウで表示
             My.Application.DoEvents()
@@ -257,7 +257,7 @@ Public Class DRAREREX_Change
             Call Comm_Conf.CommConf.Write_ConfFile()
 
             ''ガイダンス表示
-            CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0001", "請求年月", "")
+            CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0001", "請求年月", "")
 
             ''メッセージをウインドウで表示
             My.Application.DoEvents()
@@ -294,7 +294,7 @@ Public Class DRAREREX_Change
             If Trim(TextBox1.Text) = "" Then
                 Call TextBox1.Focus()
                 ''「請求年月を入力してください。。」
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
                 Exit Function
             End If
 
@@ -303,7 +303,7 @@ Public Class DRAREREX_Change
                 ' Exactly 5 characters are required, matching the MaxLength of 5 set at load.
                 Call TextBox1.Focus()
                 ''「請求年月は5桁で入力してください。」
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0012", CStr(TextBox1.Tag), CStr(5))
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0012", CStr(TextBox1.Tag), CStr(5))
                 Exit Function
             End If
 
@@ -312,7 +312,7 @@ Public Class DRAREREX_Change
                 Call TextBox1.Focus()
                 Call TextBox1.SelectAll()
                 ''「請求年月に不正な値が設定されています。」
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0002", CStr(TextBox1.Tag), "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0002", CStr(TextBox1.Tag), "")
                 Exit Function
             End If
 

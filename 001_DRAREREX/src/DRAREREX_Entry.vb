@@ -395,7 +395,7 @@ Public Class DRAREREX_Entry
         If tBox Is TextBox1 Or tBox Is TextBox2 Then
             ToolStripStatusLabel1.Text = String.Empty
         Else
-            CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0005", tBox.Tag, "")
+            CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0005", tBox.Tag, "")
 
         End If
 
@@ -412,7 +412,7 @@ Public Class DRAREREX_Entry
 
         Try
 
-            CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0005", SendObj.Tag, "")
+            CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0005", SendObj.Tag, "")
 
             Select Case SendObj.Name
                 Case "ComboBox1"
@@ -498,19 +498,19 @@ Public Class DRAREREX_Entry
             Select Case btn.Name
 
                 Case "Button1"
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0007", "", "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0007", "", "")
 
                 Case "Button2"
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0008", "", "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0008", "", "")
 
                 Case "Button3"
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0009", "", "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0009", "", "")
 
                 Case "Button4"
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
 
                 Case "Button5", "Button6", "Button7", "Button8"
-                    CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0011", btn.Text, "")
+                    CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0011", btn.Text, "")
 
             End Select
         Catch ex As Exception
@@ -896,7 +896,7 @@ Public Class DRAREREX_Entry
             Else
                 ' 訂正無
                 If sw_Mod = 0 Then
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label0, "E0006", "", "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label0, "E0006", "", "")
                     Exit Sub
                 End If
             End If
@@ -944,7 +944,7 @@ Public Class DRAREREX_Entry
             ' The file now holds every work-table row, so nothing is pending.
             sw_Mod = 0
 
-            CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0001", "福祉医療費請求書", "")
+            CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0001", "福祉医療費請求書", "")
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "システム異常")
@@ -1004,13 +1004,13 @@ Public Class DRAREREX_Entry
             ' 診療年月
             If Trim(TextBox3.Text) = "" Then
                 TextBox3.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label3, "E0001", TextBox3.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label3, "E0001", TextBox3.Tag, "")
                 Exit Function
             End If
             '桁数チェック
             If TextBox3.Text.Length <> 5 Then
                 TextBox3.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label3, "E0012", TextBox3.Tag, 5)
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label3, "E0012", TextBox3.Tag, 5)
                 Exit Function
             End If
 
@@ -1018,14 +1018,14 @@ Public Class DRAREREX_Entry
             If CommTFRE.IsGYYMM(TextBox3.Text) = False Then
                 TextBox3.Focus()
                 TextBox3.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label3, "E0002", TextBox3.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label3, "E0002", TextBox3.Tag, "")
                 Exit Function
             End If
 
             '   診療年月は前月以前でチェック
             If TextBox2.Text <= TextBox3.Text Then
                 TextBox3.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label3, "E0017", TextBox3.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label3, "E0017", TextBox3.Tag, "")
                 Exit Function
 
             End If
@@ -1034,39 +1034,39 @@ Public Class DRAREREX_Entry
             ' 福祉医療費負担者番号（Null)
             If Trim(TextBox4.Text) = "" Then
                 TextBox4.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label4, "E0001", TextBox4.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label4, "E0001", TextBox4.Tag, "")
                 Exit Function
             End If
             '桁数チェック
             If TextBox4.Text.Length <> 8 Then
                 TextBox4.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label4, "E0012", TextBox4.Tag, 8)
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label4, "E0012", TextBox4.Tag, 8)
                 Exit Function
             End If
             ' 福祉医療費負担者番号の頭は８１から始まり
             If Mid(TextBox4.Text, 1, 2) <> "81" Then
                 TextBox4.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label4, "E0002", TextBox4.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label4, "E0002", TextBox4.Tag, "")
                 Exit Function
             End If
 
             ' チェックデジットチェック
             If CommTFRE.GetChkCode(TextBox4.Text) <> Mid(TextBox4.Text, TextBox4.Text.Length, 1) Then
                 TextBox4.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label4, "E0013", TextBox4.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label4, "E0013", TextBox4.Tag, "")
                 Exit Function
             End If
 
             ' 受給者番号（Null)
             If Trim(TextBox5.Text) = "" Then
                 TextBox5.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label5, "E0001", TextBox5.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label5, "E0001", TextBox5.Tag, "")
                 Exit Function
             End If
             '桁数チェック　受給者番号は７桁固定
             If TextBox5.Text.Length <> 7 Then
                 TextBox5.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label5, "E0012", TextBox5.Tag, 7)
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label5, "E0012", TextBox5.Tag, 7)
                 Exit Function
             End If
 
@@ -1074,7 +1074,7 @@ Public Class DRAREREX_Entry
             If Trim(ComboBox1.Text) = "" Then
                 ComboBox1.Focus()
                 ComboBox1.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label6, "E0001", ComboBox1.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label6, "E0001", ComboBox1.Tag, "")
                 Exit Function
             End If
 
@@ -1082,7 +1082,7 @@ Public Class DRAREREX_Entry
             If CommTFRE.Get_HashData(CommTFRE.Hash_Nyugai, ComboBox1.Text) = "" Then
                 ComboBox1.Focus()
                 ComboBox1.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label6, "E0003", ComboBox1.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label6, "E0003", ComboBox1.Tag, "")
                 Exit Function
             End If
 
@@ -1090,14 +1090,14 @@ Public Class DRAREREX_Entry
             If Trim(ComboBox2.Text) = "" Then
                 ComboBox2.Focus()
                 ComboBox2.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label7, "E0001", ComboBox2.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label7, "E0001", ComboBox2.Tag, "")
                 Exit Function
             End If
             ' 一般後期区分参照チェック
             If CommTFRE.Get_HashData(CommTFRE.Hash_Ipan, ComboBox2.Text) = "" Then
                 ComboBox2.Focus()
                 ComboBox2.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label7, "E0003", ComboBox2.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label7, "E0003", ComboBox2.Tag, "")
                 Exit Function
             End If
 
@@ -1105,14 +1105,14 @@ Public Class DRAREREX_Entry
             If Trim(ComboBox2.Text) = "" Then
                 ComboBox2.Focus()
                 ComboBox2.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label7, "E0001", ComboBox2.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label7, "E0001", ComboBox2.Tag, "")
                 Exit Function
             End If
             ' 一般後期区分参照チェック
             If CommTFRE.Get_HashData(CommTFRE.Hash_Ipan, ComboBox2.Text) = "" Then
                 ComboBox2.Focus()
                 ComboBox2.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label7, "E0003", ComboBox2.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label7, "E0003", ComboBox2.Tag, "")
                 Exit Function
             End If
             ' 特殊区分参照チェック
@@ -1120,27 +1120,27 @@ Public Class DRAREREX_Entry
                 If CommTFRE.Get_HashData(CommTFRE.Hash_Tokushu, ComboBox3.Text) = "" Then
                     ComboBox3.Focus()
                     ComboBox3.SelectAll()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label8, "E0003", ComboBox3.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label8, "E0003", ComboBox3.Tag, "")
                     Exit Function
                 End If
             End If
             ' 氏名（Null)
             If Trim(TextBox9.Text) = "" Then
                 TextBox9.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label9, "E0001", TextBox9.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label9, "E0001", TextBox9.Tag, "")
                 Exit Function
             End If
             ' 使用不可文字チェック（カンマ）**************************************************************
             If InStr(TextBox9.Text, ",") > 0 Then
                 TextBox9.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label9, "E0004", TextBox9.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label9, "E0004", TextBox9.Tag, "")
                 Exit Function
             End If
 
             ' 文字列チェック
             If LenB(TextBox9.Text) > 200 Then
                 TextBox9.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label9, "E0014", TextBox9.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label9, "E0014", TextBox9.Tag, "")
                 Exit Function
             End If
 
@@ -1148,52 +1148,52 @@ Public Class DRAREREX_Entry
             If Trim(ComboBox4.Text) = "" Then
                 ComboBox4.Focus()
                 ComboBox4.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label10, "E0001", ComboBox4.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label10, "E0001", ComboBox4.Tag, "")
                 Exit Function
             End If
             ' 性別リスト参照チェック
             If CommTFRE.Get_HashData(CommTFRE.Hash_Seibetu, ComboBox4.Text) = "" Then
                 ComboBox4.Focus()
                 ComboBox4.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label10, "E0003", ComboBox4.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label10, "E0003", ComboBox4.Tag, "")
                 Exit Function
             End If
 
             ' 生年月日（Null)
             If Trim(TextBox11.Text) = "" Then
                 TextBox11.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label11, "E0001", TextBox11.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label11, "E0001", TextBox11.Tag, "")
                 Exit Function
             End If
             '桁数チェック
             If TextBox11.Text.Length <> 7 Then
                 TextBox11.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label11, "E0012", TextBox11.Tag, 7)
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label11, "E0012", TextBox11.Tag, 7)
                 Exit Function
             End If
             ' 生年月日（GYYMMDD)
             If CommTFRE.IsGYYMMDD(TextBox11.Text) = False Then
                 TextBox11.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label11, "E0002", TextBox11.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label11, "E0002", TextBox11.Tag, "")
                 Exit Function
             End If
             '   生年月日は月初以前でチェック
             If TextBox2.Text + "01" <= TextBox11.Text Then
                 TextBox11.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label11, "E0017", TextBox11.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label11, "E0017", TextBox11.Tag, "")
                 Exit Function
 
             End If
             ' 保険者番号（Null)
             If Trim(TextBox12.Text) = "" Then
                 TextBox12.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label12, "E0001", TextBox12.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label12, "E0001", TextBox12.Tag, "")
                 Exit Function
             End If
             ' チェックデジットチェック
             If CommTFRE.GetChkCode(TextBox12.Text) <> Mid(TextBox12.Text, TextBox12.Text.Length, 1) Then
                 TextBox12.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label12, "E0013", TextBox12.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label12, "E0013", TextBox12.Tag, "")
                 Exit Function
             End If
 
@@ -1204,27 +1204,27 @@ Public Class DRAREREX_Entry
                 ' 入院年月日（Null)
                 If Trim(TextBox13.Text) = "" Then
                     TextBox13.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label13, "E0001", TextBox13.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label13, "E0001", TextBox13.Tag, "")
                     Exit Function
                 End If
 
                 '桁数チェック
                 If TextBox13.Text.Length <> 7 Then
                     TextBox13.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label13, "E0012", TextBox13.Tag, 7)
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label13, "E0012", TextBox13.Tag, 7)
                     Exit Function
                 End If
 
                 ' 入院年月日（GYYMMDD)
                 If CommTFRE.IsGYYMMDD(TextBox13.Text) = False Then
                     TextBox13.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label13, "E0002", TextBox13.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label13, "E0002", TextBox13.Tag, "")
                     Exit Function
                 End If
                 '   入院年月日は月初以前でチェック
                 If TextBox2.Text + "01" <= TextBox13.Text Then
                     TextBox13.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label13, "E0017", TextBox13.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label13, "E0017", TextBox13.Tag, "")
                     Exit Function
 
                 End If
@@ -1233,7 +1233,7 @@ Public Class DRAREREX_Entry
             ' 診療日（通院・入院）
             If Trim(TextBox14.Text) = "" Then
                 TextBox14.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label14, "E0001", TextBox14.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label14, "E0001", TextBox14.Tag, "")
                 Exit Function
             End If
 
@@ -1245,59 +1245,59 @@ Public Class DRAREREX_Entry
             If CommTFRE.Get_HashData(CommTFRE.Hash_KyufuWari, ComboBox5.Text) = "" Then
                 ComboBox5.Focus()
                 ComboBox5.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label15, "E0003", ComboBox5.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label15, "E0003", ComboBox5.Tag, "")
                 Exit Function
             End If
 
             ' 福祉点数(Null)
             If Trim(TextBox16.Text) = "" Then
                 TextBox16.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label16, "E0001", TextBox16.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label16, "E0001", TextBox16.Tag, "")
                 Exit Function
             End If
             ' ０チェック
             If (Integer.Parse(Trim(TextBox16.Text))) = 0 Then
                 TextBox16.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label16, "E0002", TextBox16.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label16, "E0002", TextBox16.Tag, "")
                 Exit Function
             End If
 
             ' 福祉請求額(Null)
             If Trim(TextBox17.Text) = "" Then
                 TextBox17.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label17, "E0001", TextBox17.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label17, "E0001", TextBox17.Tag, "")
                 Exit Function
             End If
             ' ０チェック
             If (Integer.Parse(Trim(TextBox17.Text))) = 0 Then
                 TextBox17.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label17, "E0002", TextBox17.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label17, "E0002", TextBox17.Tag, "")
                 Exit Function
             End If
 
             ' 使用不可文字チェック（カンマ）**************************************************************
             If InStr(TextBox19.Text, ",") > 0 Then
                 TextBox19.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label19, "E0004", TextBox19.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label19, "E0004", TextBox19.Tag, "")
                 Exit Function
             End If
             ' 文字列チェック
             If LenB(TextBox19.Text) > 78 Then
                 TextBox19.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label19, "E0014", TextBox19.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label19, "E0014", TextBox19.Tag, "")
                 Exit Function
             End If
 
             ' 使用不可文字チェック（カンマ）**************************************************************
             If InStr(TextBox20.Text, ",") > 0 Then
                 TextBox20.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label20, "E0004", TextBox20.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label20, "E0004", TextBox20.Tag, "")
                 Exit Function
             End If
             ' 文字列チェック
             If LenB(TextBox20.Text) > 38 Then
                 TextBox20.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label20, "E0014", TextBox20.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label20, "E0014", TextBox20.Tag, "")
                 Exit Function
             End If
 
@@ -1307,7 +1307,7 @@ Public Class DRAREREX_Entry
                 '桁数チェック
                 If TextBox21.Text.Length <> 8 Then
                     TextBox21.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label21, "E0012", TextBox21.Tag, 8)
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label21, "E0012", TextBox21.Tag, 8)
                     Exit Function
                 End If
 
@@ -1315,14 +1315,14 @@ Public Class DRAREREX_Entry
                 If Mid(TextBox21.Text, 1, 2) = "81" Then
                     TextBox21.Focus()
                     TextBox21.SelectAll()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label21, "E0002", TextBox21.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label21, "E0002", TextBox21.Tag, "")
                     Exit Function
                 End If
 
                 ' チェックデジットチェック
                 If CommTFRE.GetChkCode(TextBox21.Text) <> Mid(TextBox21.Text, TextBox21.Text.Length, 1) Then
                     TextBox21.Focus()
-                    CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label21, "E0013", TextBox21.Tag, "")
+                    CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label21, "E0013", TextBox21.Tag, "")
                     Exit Function
                 End If
             End If
@@ -1330,14 +1330,14 @@ Public Class DRAREREX_Entry
             ' 使用不可文字チェック（カンマ）**************************************************************
             If InStr(TextBox23.Text, ",") > 0 Then
                 TextBox23.Focus()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label23, "E0004", TextBox23.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label23, "E0004", TextBox23.Tag, "")
                 Exit Function
             End If
             ' 文字列チェック
             If LenB(TextBox23.Text) > 200 Then
                 TextBox23.Focus()
                 TextBox23.SelectAll()
-                CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label23, "E0014", TextBox23.Tag, "")
+                CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label23, "E0014", TextBox23.Tag, "")
                 Exit Function
             End If
         Catch ex As Exception
@@ -1417,7 +1417,7 @@ Public Class DRAREREX_Entry
                 Case "Button6"
                     ' When FormOpen_Chk returns False, E0016 is shown instead of opening the list.
                     If CommTFRE.FormOpen_Chk("DRAREREX_List") = False Then             ' 個別一覧選択メニュー
-                        CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label0, "E0016", "", "")
+                        CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label0, "E0016", "", "")
                         Exit Sub
                     End If
                     Dim frm As New DRAREREX_List

@@ -12,7 +12,7 @@ Public Class DRAREREX_List
 
             If Comm_FESD001.CommFESD001.Get_RowCnt() = 0 Then
                 ' 「該当データなし」
-                Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
+                Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
                 Button1.Enabled = False
             End If
             DataGridView1.Focus()
@@ -25,7 +25,7 @@ Public Class DRAREREX_List
     End Sub
 
     Private Sub DataGridView1_GotFocus(sender As Object, e As EventArgs) Handles DataGridView1.GotFocus
-        Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0003", "請求書", "")
+        Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0003", "請求書", "")
     End Sub
 
     ' EnterキーをTABキー変換（一覧の上では選択）
@@ -52,9 +52,9 @@ Public Class DRAREREX_List
         Try
             Select Case bName.Name
                 Case "Button1"
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
                 Case "Button2"
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
             End Select
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "システム異常")

@@ -27,7 +27,7 @@ Public Class DRAREREX_OutPut
 
         tBox.SelectAll()
 
-        Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0005", CStr(tBox.Tag), "")
+        Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0005", CStr(tBox.Tag), "")
     End Sub
 
     ' EnterキーをTABキー変換
@@ -65,9 +65,9 @@ Public Class DRAREREX_OutPut
         Try
             Select Case bName.Name
                 Case "Button1"
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
                 Case "Button2"
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
             End Select
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "システム異常")
@@ -114,12 +114,12 @@ Public Class DRAREREX_OutPut
 
         If Trim(TextBox1.Text) = "" Then
             Call TextBox1.Focus()
-            Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
+            Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
             Exit Function
         End If
         If File.Exists(Comm_FESD001.CommFESD001.FilePath) = False Then
             Call TextBox1.Focus()
-            Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
+            Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
             Exit Function
         End If
 
@@ -132,7 +132,7 @@ Public Class DRAREREX_OutPut
     Public Sub File_Out()
         File.Copy(Comm_FESD001.CommFESD001.FilePath, Path.Combine(Comm_Conf.CommConf.Conf_OutPath, Comm_TFRE.CommTFRE.Get_FileName(TextBox1.Text, Comm_Conf.CommConf.Conf_IryoNum)), True)
 
-        Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0002", "福祉医療費請求書ファイル", "")
+        Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0002", "福祉医療費請求書ファイル", "")
     End Sub
 
 End Class

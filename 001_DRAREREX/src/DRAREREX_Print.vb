@@ -69,7 +69,7 @@ Public Class DRAREREX_Print
 
         tBox.SelectAll()
 
-        Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0005", CStr(tBox.Tag), "")
+        Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0005", CStr(tBox.Tag), "")
     End Sub
 
     Private Sub TextBox_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseClick
@@ -127,9 +127,9 @@ Public Class DRAREREX_Print
             Select Case bName.Name
                 Case "Button1"
                     '## フォーカスにより表示するメッセージの取得
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0022", bName.Text, "")
                 Case "Button2"
-                    Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
+                    Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0010", Me.Text, "")
             End Select
 
         Catch ex As Exception
@@ -177,7 +177,7 @@ Public Class DRAREREX_Print
             End If
 
             'メッセージ出力
-            Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0004", "福祉医療費請求書リスト", "")
+            Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0004", "福祉医療費請求書リスト", "")
         Catch ex As Exception
             ' エラーの場合
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "システム異常")
@@ -203,13 +203,13 @@ Public Class DRAREREX_Print
             If Trim(TextBox1.Text) = "" Then
                 ' 「empty」エラーMSG(Text1)
                 Call TextBox1.Focus()
-                Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
+                Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0001", CStr(TextBox1.Tag), "")
                 Exit Function
             End If
             If System.IO.File.Exists(Comm_FESD001.CommFESD001.FilePath) = False Then
                 ' 「該当データなし」エラーMSG(Text1)
                 Call TextBox1.Focus()
-                Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
+                Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0010", "", "")
                 Exit Function
             End If
         Catch ex As Exception
@@ -238,7 +238,7 @@ Public Class DRAREREX_Print
             '## カーソルビジー
             Me.Cursor = Cursors.WaitCursor
             '## 印刷中メッセージ出力
-            Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0019", "", "")
+            Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0019", "", "")
             My.Application.DoEvents()
 
             '## 印刷データ出力
@@ -407,7 +407,7 @@ Public Class DRAREREX_Print
             If Not xlsData.FileSave(str_chkfile, False).IsResult Then
                 ' 「保存に失敗しました。」エラーMSG(Text1)
                 Call TextBox1.Focus()
-                Call Comm_TFRE.CommTFRE.ErrMsgDipyOut(ToolStripStatusLabel1, Label1, "E0009", "印刷処理", "")
+                Call Comm_TFRE.CommTFRE.ErrMsgDispOut(ToolStripStatusLabel1, Label1, "E0009", "印刷処理", "")
                 ' Exit Function still runs the Finally block. The result stays False, so the
                 ' caller skips its completion message.
                 Exit Function
@@ -417,7 +417,7 @@ Public Class DRAREREX_Print
             Call xlsData.ExcelPrint()
 
             'メッセージ出力
-            Call Comm_TFRE.CommTFRE.MsgDipyOut(ToolStripStatusLabel1, "G0004", "福祉医療費請求書リスト", "")
+            Call Comm_TFRE.CommTFRE.MsgDispOut(ToolStripStatusLabel1, "G0004", "福祉医療費請求書リスト", "")
 
         Catch ex As Exception
             ' Rethrows to Button1_Click, which shows the message. The Finally block still closes
